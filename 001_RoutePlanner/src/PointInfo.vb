@@ -1,0 +1,21 @@
+Imports midPoint = RoutePlanner.wayPoint.midPoint
+Imports ExtMath = ExtendedMath.Math
+
+''' <summary>
+''' Struktura zawierajaca dane fizyczne punktu trasy
+''' </summary>
+Public Structure PointInfo
+    ''' <summary>
+    ''' Dim in a Structure means Public, and assigning a PointInfo copies all nine fields, so
+    ''' changing a copy leaves the original unchanged.
+    ''' </summary>
+    Dim X As Double 'współrzędna pozioma
+    Dim Y As Double 'współrzędna pionowa
+    Dim FKP As Double ' numer kilometr przod
+    Dim RKP As Double ' numer kilometr wstecz
+    Dim Hdg As Double ' kierunek stycznej
+    Dim Lat As Double ' szerokosc geograficzna
+    Dim Lon As Double ' dlugosc geograficzna
+    Dim EllFKP As Double ' numer kilometra elipsoidalny przod
+    Dim EllRKP As Double ' numer kilometra elipsoidalny wstecz
+End Structure
