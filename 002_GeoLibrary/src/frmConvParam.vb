@@ -26,7 +26,7 @@ Public Class frmConvParam
         cbRotUnit.SelectedIndex = 1
         ' The method is chosen by the first letter of Method. An empty or unknown value falls back
         ' to Geocentric Translation.
-        Select Case Left(ActiveParam.Method, 1)
+        Select Case Strings.Left(ActiveParam.Method, 1)
             Case "G"
                 ' Setting the index raises cbMethod_Changed, which enables the boxes this method
                 ' needs.
@@ -48,7 +48,7 @@ Public Class frmConvParam
     ''' The branch is picked by the first letter of Param.Method. The function always returns True.
     ''' </summary>
     Public Function UpdateParamFields(ByVal Param As ConversionParameters) As Boolean
-        Select Case Left(Param.Method, 1)
+        Select Case Strings.Left(Param.Method, 1)
             Case "G"
                 tbDX.Text = Format(ActiveParam.DeltaX, "0.0000")
                 tbDY.Text = Format(ActiveParam.DeltaY, "0.0000")
