@@ -56,11 +56,11 @@ Module PreviewFunctions
                 If Not TpSetting.IsShapeAlign Then
                     ' GfKps is indexed here by whole units of forward KP. The truncated FKP picks
                     ' the entry at this turning point, and its neighbours give the incoming and
-                    ' outgoing legs.
+                    ' outgoing legs; at the route start the incoming leg is the outgoing one.
                     OldKPindex = CInt(Math.Truncate(Route.Segments(Ic).StartPoint.FKP))
                     'calculate angle of Local Tangent
-                    AngleRad0 = CalcHeading(GfKps(OldKPindex - 1), GfKps(OldKPindex)) 'angle incoming
-                    AngleRad1 = CalcHeading(GfKps(OldKPindex), GfKps(OldKPindex + 1)) 'angle outgoing 
+                    AngleRad0 = EMath.CalcHeading(GfKps(Math.Max(OldKPindex - 1, 0)), GfKps(Math.Max(OldKPindex, 1))) 'angle incoming
+                    AngleRad1 = EMath.CalcHeading(GfKps(OldKPindex), GfKps(OldKPindex + 1)) 'angle outgoing 
                     ' The mark faces along the mean of the incoming and outgoing headings, turned
                     ' back by π/2. Example: incoming 0 and outgoing π/2 give π/4 − π/2, fitted to
                     ' 7π/4.
@@ -156,7 +156,7 @@ Module PreviewFunctions
                         ' 2R). Example: R = 100 and c = 100 give 2·asin(0.5) = π/3 (60°). A chord
                         ' longer than 2R makes Asin return NaN.
                         SegmAngle = CSng(2 * Math.Asin(ChordLength / 2 / CurveRadiousMpp))
-                        RadChordHead = CSng(CalcHeading(Curve1, Curve2))
+                        RadChordHead = CSng(EMath.CalcHeading(Curve1, Curve2))
                         If Route.Segments(Ic).IsBendLeft Then
                             ' (2π − θ)/2 − π/2 reduces to π/2 − θ/2, the base angle of the
                             ' isosceles triangle start–centre–end, so IntAngle is the direction
@@ -237,7 +237,7 @@ Module PreviewFunctions
                     Curve2.Y = Route.Segments(Ic).EndPoint.Y
                     ChordLength = Math.Sqrt((Curve1.X - Curve2.X) ^ 2 + (Curve1.Y - Curve2.Y) ^ 2)
                     SegmAngle = CSng(2 * Math.Asin(ChordLength / 2 / CurveRadiousMpp))
-                    RadChordHead = CSng(CalcHeading(Curve1, Curve2))
+                    RadChordHead = CSng(EMath.CalcHeading(Curve1, Curve2))
                     If Route.Segments(Ic).IsBendLeft Then
                         IntAngle = AngleFit2pi(RadChordHead + (2 * Math.PI - SegmAngle) / 2 - (Math.PI / 2), True)
                         adfAngleRad1 = AngleFit2pi(Math.PI - IntAngle - SegmAngle, True)
@@ -293,8 +293,8 @@ Module PreviewFunctions
             If Not TpSetting.IsShapeAlign Then
                 OldKPindex = CInt(Math.Truncate(Route.Segments(Route.SegmentCount - 1).EndPoint.FKP))
                 'calculate angle of Local Tangent
-                AngleRad0 = CalcHeading(GfKps(OldKPindex - 1), GfKps(OldKPindex)) 'angle incoming
-                AngleRad1 = CalcHeading(GfKps(OldKPindex), GfKps(OldKPindex + 1)) 'angle outgoing 
+                AngleRad0 = EMath.CalcHeading(GfKps(OldKPindex - 1), GfKps(OldKPindex)) 'angle incoming
+                AngleRad1 = EMath.CalcHeading(GfKps(OldKPindex), GfKps(OldKPindex + 1)) 'angle outgoing 
                 Tpvertex.MarkHeading = AngleFit2pi((AngleRad0 + AngleRad1) / 2 - Math.PI / 2, True)
             Else
                 Tpvertex.MarkHeading = 0
@@ -348,7 +348,7 @@ Module PreviewFunctions
                 Curve2.Y = Route.Segments(KPindex).EndPoint.Y
                 ChordLength = Math.Sqrt((Curve1.X - Curve2.X) ^ 2 + (Curve1.Y - Curve2.Y) ^ 2)
                 SegmAngle = CSng(2 * Math.Asin(ChordLength / 2 / CurveRadiousMpp))
-                RadChordHead = CSng(CalcHeading(Curve1, Curve2))
+                RadChordHead = CSng(EMath.CalcHeading(Curve1, Curve2))
                 If Route.Segments(KPindex).IsBendLeft Then
                     ' Same start-to-centre direction as for the labels: chord heading ± (π/2 −
                     ' θ/2).
@@ -367,7 +367,7 @@ Module PreviewFunctions
                 adfAngleRad1 = AngleFit2pi(adfAngleRad1, True)
                 ' Going R along the start-to-centre direction lands on the curve centre. The arc's
                 ' bounding square is that centre ± R.
-                FlagInfo = RangeBearing(Curve1, CurveRadiousMpp, adfAngleRad0, True)
+                FlagInfo = EMath.RangeBearing(Curve1, CurveRadiousMpp, adfAngleRad0, True)
                 CrvCtrl.X = CInt((FlagInfo.X - CurveRadiousMpp - BmpRange.Xmin) / BmpMpP)
                 ' The top edge uses centre.Y + R because world Y grows upward while bitmap rows
                 ' grow downward. Example: R = 100 at 2 units per pixel gives a 100 × 100 pixel
@@ -777,11 +777,11 @@ Module PreviewFunctions
         For Ic As Integer = 0 To maxKP - 1 Step prop.Interval
 
             'draw direction line KP flag
-            AngleFlagRad = CalcHeading(KPlist(Ic), KPlist(Ic + 1)) + Math.PI / 2
+            AngleFlagRad = EMath.CalcHeading(KPlist(Ic), KPlist(Ic + 1)) + Math.PI / 2
             If prop.Side Then AngleFlagRad = AngleFit2pi(AngleFlagRad - Math.PI, True)
             IpKps(0).X = KPlist(Ic).X
             IpKps(0).Y = KPlist(Ic).Y
-            IpKps(1) = RangeBearing(IpKps(0), prop.Offset, AngleFlagRad, True)
+            IpKps(1) = EMath.RangeBearing(IpKps(0), prop.Offset, AngleFlagRad, True)
             Plocation.X = CSng((IpKps(0).X - Vrange.Xmin) / mpp)
             Plocation.Y = CSng(-(IpKps(0).Y - Vrange.Ymax) / mpp)
             Ptarget.X = CSng((IpKps(1).X - Vrange.Xmin) / mpp)
@@ -809,7 +809,7 @@ Module PreviewFunctions
                     RefH = prop.Offset + prop.ShapeWidth / 2
             End Select
             ' The label and shape centre sit RefH out along the flag, just past the line end.
-            NewKPflag = RangeBearing(IpKps(0), RefH, AngleFlagRad, True)
+            NewKPflag = EMath.RangeBearing(IpKps(0), RefH, AngleFlagRad, True)
             Plocation.X = CInt((NewKPflag.X - Vrange.Xmin) / mpp)
             Plocation.Y = CInt(-(NewKPflag.Y - Vrange.Ymax) / mpp)
             dwg.TranslateTransform(Plocation.X, Plocation.Y)
@@ -838,11 +838,11 @@ Module PreviewFunctions
         Next
 
         'for final KP
-        AngleFlagRad = AngleFit2pi(CalcHeading(KPlist(maxKP - 1), KPlist(maxKP)) + Math.PI / 2, True)
+        AngleFlagRad = AngleFit2pi(EMath.CalcHeading(KPlist(maxKP - 1), KPlist(maxKP)) + Math.PI / 2, True)
         If prop.Side Then AngleFlagRad = AngleFit2pi(AngleFlagRad - Math.PI, True)
         IpKps(0).X = KPlist(maxKP).X
         IpKps(0).Y = KPlist(maxKP).Y
-        IpKps(1) = RangeBearing(IpKps(0), prop.Offset, AngleFlagRad, True)
+        IpKps(1) = EMath.RangeBearing(IpKps(0), prop.Offset, AngleFlagRad, True)
         Plocation.X = CInt((IpKps(0).X - Vrange.Xmin) / mpp)
         Plocation.Y = CInt(-(IpKps(0).Y - Vrange.Ymax) / mpp)
         Ptarget.X = CInt((IpKps(1).X - Vrange.Xmin) / mpp)
@@ -864,7 +864,7 @@ Module PreviewFunctions
                 TextRot = AngleFit2pi(-AngleFlagRad + Math.PI, True)
                 RefH = prop.Offset + prop.ShapeWidth / 2
         End Select
-        NewKPflag = RangeBearing(IpKps(0), RefH, AngleFlagRad, True)
+        NewKPflag = EMath.RangeBearing(IpKps(0), RefH, AngleFlagRad, True)
         Plocation.X = CInt((NewKPflag.X - Vrange.Xmin) / mpp)
         Plocation.Y = CInt((-(NewKPflag.Y - Vrange.Ymax)) / mpp)
         dwg.TranslateTransform(Plocation.X, Plocation.Y)

@@ -135,7 +135,7 @@ Module ProjFunctions
             Next
             ' One more whole KP can fall after the loop's last station. With start 3.4 and length
             ' 5.9 the loop ends at KP 8, and this adds KP 9 at 5.6 along.
-            If (RefRoute.Segments(i).EndPoint.FKP - KompKP) > 1 Then
+            If (RefRoute.Segments(i).EndPoint.FKP - KompKP) >= 1 Then
                 LastStation = Fix(RefRoute.Segments(i).Length) + 1
                 If RefRoute.Segments(i).IsLine Then 'Hvis segment er en linje
                     Station.X = RefRoute.Segments(i).StartPoint.X - (LastStation - Increment) / RefRoute.Segments(i).Length * (RefRoute.Segments(i).StartPoint.X - RefRoute.Segments(i).EndPoint.X)

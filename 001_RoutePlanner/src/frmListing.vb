@@ -108,8 +108,8 @@ Public Class frmListing
             SaveListFile.FileName = NwExtListName
             Dim LastSlash As Integer
             Dim ListDir As String
-            LastSlash = InStrRev(storeRTE, "\")
-            ' The start folder is the route path up to its last backslash, e.g. "D:\r".
+            LastSlash = InStrRev(storeRTE, IO.Path.DirectorySeparatorChar)
+            ' The start folder is the route path up to its last path separator, e.g. "D:\r".
             ListDir = Microsoft.VisualBasic.Left(storeRTE, LastSlash - 1)
             SaveListFile.InitialDirectory = ListDir
         End If
@@ -185,7 +185,7 @@ Public Class frmListing
             SaveListFile.FileName = NwExtListName
             Dim LastSlash As Integer
             Dim ListDir As String
-            LastSlash = InStrRev(storeRTE, "\")
+            LastSlash = InStrRev(storeRTE, IO.Path.DirectorySeparatorChar)
             ListDir = Microsoft.VisualBasic.Left(storeRTE, LastSlash - 1)
             SaveListFile.InitialDirectory = ListDir
 
@@ -257,7 +257,7 @@ Public Class frmListing
             SaveListFile.FileName = NwExtListName
             Dim LastSlash As Integer
             Dim ListDir As String
-            LastSlash = InStrRev(storeRTE, "\")
+            LastSlash = InStrRev(storeRTE, IO.Path.DirectorySeparatorChar)
             ListDir = Microsoft.VisualBasic.Left(storeRTE, LastSlash - 1)
             SaveListFile.InitialDirectory = ListDir
         End If

@@ -549,6 +549,7 @@ Partial Class frmMain
         'frmMain
         '
         Me.AllowDrop = True
+        Me.KeyPreview = True
         Me.AutoScaleDimensions = New System.Drawing.SizeF(8.0!, 16.0!)
         Me.AutoScaleMode = System.Windows.Forms.AutoScaleMode.Font
         Me.ClientSize = New System.Drawing.Size(1069, 657)

@@ -127,6 +127,14 @@ Public Class frmMain
             ' Fill data to verify
             If ActiveRoute.IsRouteLoaded = True Then
                 storeRTE = strFile
+                RouteRange.Xmax = ActiveRoute.MaximumX
+                RouteRange.Xmin = ActiveRoute.MinimumX
+                RouteRange.Ymax = ActiveRoute.MaximumY
+                RouteRange.Ymin = ActiveRoute.MinimumY
+                RouteRange.RangeX = ActiveRoute.RangeX
+                RouteRange.RangeY = ActiveRoute.RangeY
+                IsGFKPAvail = ComputeGridKPs(ActiveRoute, GFKPlist, GRKPlist)
+                IsGRKPAvail = IsGFKPAvail
                 ' Set the centre of the view and the Metre Per Pixel (mpp)
                 SetCenter(ViewRange, dwgPanel.Width, dwgPanel.Height, centralcoord, RouteRange)
                 mpp = SetMPP(ViewRange, RouteRange)
@@ -158,7 +166,7 @@ Public Class frmMain
         End If
     End Sub ' FINE DragDrop
 
-    Private Sub frmMain_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragEnter
+    Private Sub frmMain_DragEnter(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles MyBase.DragEnter, dwgPanel.DragEnter, Menu0.DragEnter, TblPanSettings.DragEnter
         If e.Data.GetDataPresent(DataFormats.FileDrop) Then
             ' File drops are accepted as a link and all other data is refused.
             e.Effect = DragDropEffects.Link
@@ -175,11 +183,11 @@ Public Class frmMain
         Me.Text = "Route Planner" + " v." + My.Application.Info.Version.ToString
         ' Set the program icon
         Me.Icon = My.Resources.MoonStar1
-        ' Location is the full path of the executable. Cutting at the last backslash keeps its
+        ' Location is the full path of the executable. Cutting at the last path separator keeps its
         ' folder, for example "...\RP\RoutePlanner.exe" becomes "...\RP".
         refPath = System.Reflection.Assembly.GetEntryAssembly.Location ' Original
         Dim pos As Integer
-        pos = InStrRev(refPath, "\")
+        pos = InStrRev(refPath, IO.Path.DirectorySeparatorChar)
         refPath = Microsoft.VisualBasic.Left(refPath, pos - 1)
         CfgPath = refPath + "\rpcfg"
         CrsPath = refPath + "\crs"
@@ -339,6 +347,14 @@ Public Class frmMain
             ' Fill data to verify
             If ActiveRoute.IsRouteLoaded = True Then
                 storeRTE = arg(1)
+                RouteRange.Xmax = ActiveRoute.MaximumX
+                RouteRange.Xmin = ActiveRoute.MinimumX
+                RouteRange.Ymax = ActiveRoute.MaximumY
+                RouteRange.Ymin = ActiveRoute.MinimumY
+                RouteRange.RangeX = ActiveRoute.RangeX
+                RouteRange.RangeY = ActiveRoute.RangeY
+                IsGFKPAvail = ComputeGridKPs(ActiveRoute, GFKPlist, GRKPlist)
+                IsGRKPAvail = IsGFKPAvail
                 ' Set the centre of the view and the Metre Per Pixel (mpp)
                 SetCenter(ViewRange, dwgPanel.Width, dwgPanel.Height, centralcoord, RouteRange)
                 mpp = SetMPP(ViewRange, RouteRange)
@@ -492,7 +508,7 @@ Public Class frmMain
             tmppnt = (dwgPanel.PointToClient(Control.MousePosition))
             pann.X = tmppnt.X - startpan.X
             pann.Y = tmppnt.Y - startpan.Y
-            If ActiveRoute.IsRouteLoaded = True Then
+            If Not IsNothing(ActiveRoute) AndAlso ActiveRoute.IsRouteLoaded = True Then
                 ' The centre moves opposite to the drag so the drawing follows the cursor. X is
                 ' subtracted and Y added because screen Y points down. With mpp 2, a drag of 40 px
                 ' right and 30 px down moves the centre 80 units west and 60 units north.
