@@ -183,7 +183,7 @@ Module OtherFunctions
     ''' <summary>
     ''' Lists the turning points of the route, one row each, with the segment that starts there.
     ''' </summary>
-    Public Sub UpdateList(ByVal grid As DataGridView, ByVal Segments() As Class_Route.Segment, ByVal fmt As ExportFormats)
+    Public Sub UpdateList(ByVal grid As DataGridView, ByVal Segments() As RouteSegment, ByVal fmt As ExportFormats)
         grid.Rows.Clear()
         For i As Integer = 0 To Segments.Length
             If i < Segments.Length Then

@@ -116,7 +116,7 @@ Public Class frmMain
         ' Only the first dropped file is used. With no file, strFile stays empty and the extension
         ' test below fails.
         Dim dataPresent() As String = e.Data.GetFormats
-        Dim unicodeLoc As Integer = Array.IndexOf(dataPresent, "FileNameW")
+        Dim unicodeLoc As Integer = Array.IndexOf(dataPresent, DataFormats.FileDrop)
         Dim droppedFiles() As String = TryCast(e.Data.GetData(dataPresent(unicodeLoc), True), String())
         Dim strFile As String = ""
         If droppedFiles IsNot Nothing AndAlso droppedFiles.Length > 0 Then strFile = droppedFiles(0)
