@@ -3,7 +3,7 @@ Option Strict On
 Option Infer Off
 Imports jaktools
 Imports jaktools.Formattings
-Imports jaktools.ColorNames
+Imports RoutePlanner.ColorNames
 Imports jaktools.EnumConst
 Imports RoutePlanner.PreviewFunctions
 Imports jaktools.ProjFunctions
