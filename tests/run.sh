@@ -5,6 +5,9 @@ cd "$(dirname "$0")"
 dotnet build Tests.vbproj -nologo -v q -clp:ErrorsOnly
 packages=$(dotnet nuget locals global-packages -l | sed 's/^global-packages: //')
 export MONO_IOMAP=all
+# The MicroStation stand-in registered as the program looks for it.
+bash ../stubs/MicroStationDGN/registry.sh /tmp/rp-registry
+export MONO_REGISTRY_PATH=/tmp/rp-registry
 set +e
 xvfb-run -a mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" bin/Debug/net48/Tests.dll -verbose | tee /tmp/xunit.out
 rc=${PIPESTATUS[0]}

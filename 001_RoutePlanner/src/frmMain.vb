@@ -1192,16 +1192,16 @@ Public Class frmMain
     Private Sub QuickHelpENG_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles QuickHelpToolStripMenuItem.Click
         Dim pathFile As String
         ' The help file is expected beside the executable and is opened through its shell
-        ' association.
-        pathFile = refPath + "\RoutePlanner_EN.chm"
+        ' association, which on Unix is the desktop's, reached through xdg-open.
+        pathFile = IO.Path.Combine(refPath, "RoutePlanner_EN.chm")
 
-        Process.Start(pathFile)
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", pathFile) Else Process.Start(pathFile)
     End Sub
     Private Sub QuickHelpITA_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsQuickHelpIt.Click
         Dim pathFile As String
         ' This is the Italian help file, in the same folder as the English one.
-        pathFile = refPath + "\RoutePlanner_IT.chm"
-        Process.Start(pathFile)
+        pathFile = IO.Path.Combine(refPath, "RoutePlanner_IT.chm")
+        If Environment.OSVersion.Platform = PlatformID.Unix Then Process.Start("xdg-open", pathFile) Else Process.Start(pathFile)
     End Sub
     Private Sub AboutToolStripMenuItem_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles AboutToolStripMenuItem.Click
         frmAboutBox.ShowDialog()
