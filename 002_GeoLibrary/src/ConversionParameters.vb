@@ -163,11 +163,12 @@ Public Class ConversionParameters
     ''' <param name="DeltaX">Delta X (m)</param>
     ''' <param name="DeltaY">Delta Y (m)</param>
     ''' <param name="DeltaZ">Delta Z (m)</param>
-    Public Shared Function SetConversion(ByVal DeltaX As Double, ByVal DeltaY As Double, ByVal DeltaZ As Double) As ConversionParameters
+    ''' <param name="MethodCode">Method code; "nd" marks a shift not yet defined</param>
+    Public Shared Function SetConversion(ByVal DeltaX As Double, ByVal DeltaY As Double, ByVal DeltaZ As Double, Optional ByVal MethodCode As String = "3p") As ConversionParameters
         ' The constructor has already zeroed rotations, scale and rotation point. The explicit
         ' zeros keep the 3 parameter rule visible.
         Dim tmp As New ConversionParameters
-        tmp.ConvMethod = "3p"
+        tmp.ConvMethod = MethodCode
         tmp.dX = DeltaX
         tmp.dY = DeltaY
         tmp.dZ = DeltaZ

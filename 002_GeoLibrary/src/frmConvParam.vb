@@ -4,6 +4,18 @@ Public Class frmConvParam
     ''' on each focus loss, so after Cancel it still holds those edits.
     ''' </summary>
     Public ActiveParam As ConversionParameters
+
+    Public Sub New(ByVal Param As ConversionParameters)
+        InitializeComponent()
+        ActiveParam = Param
+    End Sub
+
+    Public ReadOnly Property SelectedToWgs84 As ConversionParameters
+        Get
+            Return ActiveParam
+        End Get
+    End Property
+
     ''' <summary>
     ''' The caller checks DialogResult and then reads ActiveParam.
     ''' </summary>

@@ -7,6 +7,22 @@ Public Class frmEllipsoid
     Public ActiveEllips As Ellipsoid
     Public IsCustom As Boolean
 
+    ''' <summary>
+    ''' Loads the EPSG list; an ellipsoid whose name is not in it opens as custom.
+    ''' </summary>
+    Public Sub New(ByVal Ellips As Ellipsoid)
+        InitializeComponent()
+        jaktools.EPSGellipsoids.PopulateArray(EllipsList)
+        ActiveEllips = Ellips
+        IsCustom = Not EllipsList.Any(Function(x) x.Name = Ellips.Name)
+    End Sub
+
+    Public ReadOnly Property SelectedEllipsoid As Ellipsoid
+        Get
+            Return ActiveEllips
+        End Get
+    End Property
+
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         If IsCustom Then
             ' CDbl parses with the current culture and throws if either box is not a number.

@@ -5,6 +5,17 @@ Public Class frmProjection
     ''' </summary>
     Public ActiveProjParam As ProjectionParam
 
+    Public Sub New(ByVal ProjParam As ProjectionParam)
+        InitializeComponent()
+        ActiveProjParam = ProjParam
+    End Sub
+
+    Public ReadOnly Property SelectedProjection As ProjectionParam
+        Get
+            Return ActiveProjParam
+        End Get
+    End Property
+
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         Me.DialogResult = Windows.Forms.DialogResult.OK
         Me.Close()
