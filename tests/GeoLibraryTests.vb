@@ -37,7 +37,7 @@ Public Class AngleTextTests
     <Fact>
     Public Sub FormatDMSAndParseDMSAgreeOnAKnownAngle()
         Dim a As Double = MathFunctions.DegRad(12.51)
-        Assert.Equal("12:30:36.000S", FormatDMS(-a, DMSformats.DDDMMSS, 3, True, True))
+        Assert.Equal("12:30:36.000S", FormatFunctions.FormatDMS(-a, DMSformats.DDDMMSS, 3, True, True))
         Dim back As Double
         Assert.Equal("12:30:36.0000", ParseDMS("12:30:36", DMSformats.DDDMMSS, back))
         Assert.Equal(a, back, 12)

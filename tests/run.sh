@@ -9,7 +9,7 @@ export MONO_IOMAP=all
 bash ../stubs/MicroStationDGN/registry.sh /tmp/rp-registry
 export MONO_REGISTRY_PATH=/tmp/rp-registry
 set +e
-xvfb-run -a mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" bin/Debug/net48/Tests.dll -verbose | tee /tmp/xunit.out
+xvfb-run -a -s "-screen 0 1280x1024x24" mono "$packages/xunit.runner.console/2.9.3/tools/net48/xunit.console.exe" bin/Debug/net48/Tests.dll -noappdomain -verbose | tee /tmp/xunit.out
 rc=${PIPESTATUS[0]}
 set -e
 total=$(sed -n 's/.*Tests  Total: \([0-9]*\), Errors: \([0-9]*\), Failed: \([0-9]*\).*/\1 \2 \3/p' /tmp/xunit.out | tail -1)
