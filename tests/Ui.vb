@@ -103,6 +103,13 @@ Public Module Ui
         target.GetType().GetMethod(name, Hidden).Invoke(target, {target, EventArgs.Empty})
     End Sub
 
+    ''' <summary>
+    ''' Calls a method the object keeps to itself, such as a handler or a control's On... method.
+    ''' </summary>
+    Public Sub Invoke(ByVal target As Object, ByVal name As String, ParamArray args() As Object)
+        target.GetType().GetMethod(name, Hidden).Invoke(target, args)
+    End Sub
+
     Public Function Field(Of T)(ByVal target As Object, ByVal name As String) As T
         Return CType(target.GetType().GetField(name, Hidden).GetValue(target), T)
     End Function
