@@ -909,8 +909,8 @@ Public Class frmProjConv
         ' select the method to will be used first segments or gfkps
         ' look at the last segments - and start from the end of the route
         RteCtr = ActRte.SegmentCount - 1
-        ' Step 6 set the last segment's end EllRKP to GFKP(MaxGKP).EllRKP, which is exactly 0.
-        TempRteERKP = ActRte.Segments(RteCtr).EndPoint.EllRKP
+        ' The reverse pass meets the segment starts, from the last segment's back to the route start.
+        TempRteERKP = ActRte.Segments(RteCtr).StartPoint.EllRKP
         ' not using the Kp = 0 and Kp = maxKp, becaue they are allready set
         For i = 1 To MaxEKP - 1
             ' in this case when this lowest kp == maxGFKP and it has to be exaclty on this kp
@@ -929,19 +929,19 @@ Public Class frmProjConv
                 j = KPArr
             End If
             If TempRteERKP - i < 1 Then
-                v = (i - GRKP(j).EllFKP) / (ActRte.Segments(RteCtr).EndPoint.EllFKP - GRKP(j).EllFKP)
-                ERKP(i).X = (ActRte.Segments(RteCtr).EndPoint.X - GRKP(j).X) * v + GRKP(j).X
-                ERKP(i).Y = (ActRte.Segments(RteCtr).EndPoint.Y - GRKP(j).Y) * v + GRKP(j).Y
-                ERKP(i).Lon = (ActRte.Segments(RteCtr).EndPoint.Lon - GRKP(j).Lon) * v + GRKP(j).Lon
-                ERKP(i).Lat = (ActRte.Segments(RteCtr).EndPoint.Lat - GRKP(j).Lat) * v + GRKP(j).Lat
-                ERKP(i).FKP = (ActRte.Segments(RteCtr).EndPoint.FKP - GRKP(j).FKP) * v + GRKP(j).FKP
-                ERKP(i).RKP = (ActRte.Segments(RteCtr).EndPoint.RKP - GRKP(j).RKP) * v + GRKP(j).RKP
+                v = (i - GRKP(j).EllFKP) / (ActRte.Segments(RteCtr).StartPoint.EllRKP - GRKP(j).EllFKP)
+                ERKP(i).X = (ActRte.Segments(RteCtr).StartPoint.X - GRKP(j).X) * v + GRKP(j).X
+                ERKP(i).Y = (ActRte.Segments(RteCtr).StartPoint.Y - GRKP(j).Y) * v + GRKP(j).Y
+                ERKP(i).Lon = (ActRte.Segments(RteCtr).StartPoint.Lon - GRKP(j).Lon) * v + GRKP(j).Lon
+                ERKP(i).Lat = (ActRte.Segments(RteCtr).StartPoint.Lat - GRKP(j).Lat) * v + GRKP(j).Lat
+                ERKP(i).FKP = (ActRte.Segments(RteCtr).StartPoint.RKP - GRKP(j).FKP) * v + GRKP(j).FKP
+                ERKP(i).RKP = (ActRte.Segments(RteCtr).StartPoint.FKP - GRKP(j).RKP) * v + GRKP(j).RKP
                 ERKP(i).EllFKP = i
                 ERKP(i).EllRKP = EMax - i
                 ' RteCtr stops at segment 0.
                 If RteCtr <> 0 Then
                     RteCtr = RteCtr - 1
-                    TempRteERKP = ActRte.Segments(RteCtr).EndPoint.EllRKP
+                    TempRteERKP = ActRte.Segments(RteCtr).StartPoint.EllRKP
                 End If
             Else
                 v = (i - GRKP(j).EllFKP) / (GRKP(j + 1).EllFKP - GRKP(j).EllFKP)
