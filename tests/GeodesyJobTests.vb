@@ -6,27 +6,6 @@ Imports RoutePlanner
 ''' </summary>
 Public Class GeodesyJobTests
     ''' <summary>
-    ''' OnUiThread, with Mono's WindowsFormsSynchronizationContext pointed at this thread: Mono posts
-    ''' through one control made on the first UI thread of the process, so frmProjConv's background
-    ''' workers would report to a thread that has ended and the dialog would never close.
-    ''' </summary>
-    Private Shared Sub OnThread(ByVal body As Action)
-        OnUiThread(Sub()
-                       Dim here As New Control
-                       here.CreateControl()
-                       GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static).SetValue(Nothing, here)
-                       body()
-                   End Sub)
-    End Sub
-
-    Private Shared Function Opened(Optional ByVal route As String = Nothing) As frmMain
-        Dim frm As frmMain = Global.RoutePlanner.My.MyProject.Forms.frmMain
-        Answering(Sub() frm.Show())
-        If route IsNot Nothing Then Answering(Sub() Click(frm, "tsItemImport_Click"), FileAnswer(route))
-        Return frm
-    End Function
-
-    ''' <summary>
     ''' A file dialog answer that first chooses the filter (1-based, as FilterIndex counts).
     ''' </summary>
     Private Shared Function FilterAnswer(ByVal filter As Integer, ByVal path As String) As Action(Of Form)
@@ -42,7 +21,7 @@ Public Class GeodesyJobTests
 
     <Fact>
     Public Sub DefineWithARouteGivesEllipsoidalKPsThatDraw()
-        OnThread(Sub()
+        OnUiThread(Sub()
                      Dim frm As frmMain = Opened(TempFile(Example))
                      Assert.False(frm.cbEFKPactive.Enabled)
                      Assert.Empty(Answering(Sub() Click(frm, "tsMastDefine_Click"), OkAnswer(), OkAnswer(), OkAnswer()))
@@ -67,7 +46,7 @@ Public Class GeodesyJobTests
 
     <Fact>
     Public Sub ImportUnderLoadedGeodesyMirrorsTheReverseEllipsoidalKPs()
-        OnThread(Sub()
+        OnUiThread(Sub()
                      Dim crs As String = TempFile(Nothing, ".crs")
                      Assert.True(SaveDatum(crs, New Ellipsoid, ProjectionParam.SetUTM(32, True), ConversionParameters.SetConversion(0, 0, 0, "nd")))
                      Dim frm As frmMain = Opened()
@@ -102,7 +81,7 @@ Public Class GeodesyJobTests
 
     <Fact>
     Public Sub ViewShowsWhatIsDefined()
-        OnThread(Sub()
+        OnUiThread(Sub()
                      Dim frm As frmMain = Opened()
                      Dim shown As String = Nothing
                      Dim view As Action = Sub() Answering(Sub() Click(frm, "tsMastView_Click"), OkAnswer(Sub(f) shown = Controls(f).OfType(Of TextBox)().First().Text))
@@ -119,7 +98,7 @@ Public Class GeodesyJobTests
 
     <Fact>
     Public Sub SaveThenLoadRoundTripsInBothForms()
-        OnThread(Sub()
+        OnUiThread(Sub()
                      Dim frm As frmMain = Opened()
                      Dim start As String = Geodesy(frm)
                      For filter As Integer = 1 To 2
@@ -142,7 +121,7 @@ Public Class GeodesyJobTests
 
     <Fact>
     Public Sub LoadOfAnUnreadableFileShowsTheErrorAndKeepsTheGeodesy()
-        OnThread(Sub()
+        OnUiThread(Sub()
                      Dim frm As frmMain = Opened()
                      Dim start As String = Geodesy(frm)
                      For Each c In {Tuple.Create(1, "Colour: blue"), Tuple.Create(2, "<crs><ellipsoid")}

@@ -4,16 +4,6 @@ Imports RoutePlanner
 ''' The main window's own jobs, run through its handlers on its default instance.
 ''' </summary>
 Public Class MainWindowTests
-    ''' <summary>
-    ''' Shows the main window (its Load runs) and imports the route file through File > Import.
-    ''' </summary>
-    Friend Shared Function Opened(ByVal route As String) As frmMain
-        Dim frm As frmMain = Global.RoutePlanner.My.MyProject.Forms.frmMain
-        Answering(Sub() frm.Show())
-        Answering(Sub() Click(frm, "tsItemImport_Click"), FileAnswer(route))
-        Return frm
-    End Function
-
     <Fact>
     Public Sub StartWritesTheDefaultSettingsThenReadsThem()
         OnUiThread(Sub()
@@ -80,8 +70,7 @@ Public Class MainWindowTests
     <Fact>
     Public Sub DroppedRouteFileIsRangedListedAndDrawn()
         OnUiThread(Sub()
-                       Dim frm As frmMain = Global.RoutePlanner.My.MyProject.Forms.frmMain
-                       Answering(Sub() frm.Show())
+                       Dim frm As frmMain = Opened()
                        Dim data As New DataObject(DataFormats.FileDrop, {TempFile(Example)})
                        Dim enter As New DragEventArgs(data, 0, 0, 0, DragDropEffects.All, DragDropEffects.None)
                        ' The drawing panel accepts the drop as the window does.

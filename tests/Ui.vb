@@ -25,6 +25,11 @@ Public Module Ui
         Dim failure As Exception = Nothing
         Dim t As New Threading.Thread(Sub()
                                           Try
+                                              ' Mono posts background workers' results through a control of the first UI
+                                              ' thread; this thread's own control takes them here.
+                                              Dim here As New Control
+                                              here.CreateControl()
+                                              GetType(WindowsFormsSynchronizationContext).GetField("invoke_control", BindingFlags.NonPublic Or BindingFlags.Static).SetValue(Nothing, here)
                                               body()
                                           Catch ex As Exception
                                               failure = ex
@@ -35,6 +40,16 @@ Public Module Ui
         t.Join()
         If failure IsNot Nothing Then Runtime.ExceptionServices.ExceptionDispatchInfo.Capture(failure).Throw()
     End Sub
+
+    ''' <summary>
+    ''' Shows the main window (its Load runs) and imports the route file, if any, through File > Import.
+    ''' </summary>
+    Public Function Opened(Optional ByVal route As String = Nothing) As RoutePlanner.frmMain
+        Dim frm As RoutePlanner.frmMain = Global.RoutePlanner.My.MyProject.Forms.frmMain
+        Answering(Sub() frm.Show())
+        If route IsNot Nothing Then Answering(Sub() Click(frm, "tsItemImport_Click"), FileAnswer(route))
+        Return frm
+    End Function
 
     ''' <summary>
     ''' Runs action; each modal dialog it opens is handed once to the next of answers (a message
