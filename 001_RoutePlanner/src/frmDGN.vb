@@ -202,10 +202,10 @@ Public Class frmDGN
                 For counter = 0 To LastKP Step GFKPprop.Interval
                     If counter > 0 Then
                         ' The heading at a KP is the mean of the incoming and outgoing headings.
-                        ' At index 0 both are the outgoing heading. Reading counter + 1 means
-                        ' every stepped index must have a following point in the list.
+                        ' At index 0 both are the outgoing heading; at the last index both are
+                        ' the incoming one.
                         Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(counter - 1), GFKPlist(counter))
-                        cpgfkp = jaktools.EMath.CalcHeading(GFKPlist(counter), GFKPlist(counter + 1))
+                        cpgfkp = jaktools.EMath.CalcHeading(GFKPlist(Math.Min(counter, LastKP - 1)), GFKPlist(Math.Min(counter + 1, LastKP)))
                     Else
                         Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(counter), GFKPlist(counter + 1))
                         cpgfkp = jaktools.EMath.CalcHeading(GFKPlist(counter), GFKPlist(counter + 1))
@@ -247,7 +247,7 @@ Public Class frmDGN
                 For counter = 0 To LastKP Step GRKPprop.Interval
                     If counter > 0 Then
                         Frgfkp = jaktools.EMath.CalcHeading(GRKPlist(counter - 1), GRKPlist(counter))
-                        cpgfkp = jaktools.EMath.CalcHeading(GRKPlist(counter), GRKPlist(counter + 1))
+                        cpgfkp = jaktools.EMath.CalcHeading(GRKPlist(Math.Min(counter, LastKP - 1)), GRKPlist(Math.Min(counter + 1, LastKP)))
                     Else
                         Frgfkp = jaktools.EMath.CalcHeading(GRKPlist(counter), GRKPlist(counter + 1))
                         cpgfkp = jaktools.EMath.CalcHeading(GRKPlist(counter), GRKPlist(counter + 1))
@@ -279,7 +279,7 @@ Public Class frmDGN
                 For counter = 0 To ForGFKP Step EFKPprop.Interval
                     If counter > 0 Then
                         Frgfkp = jaktools.EMath.CalcHeading(EFKPlist(counter - 1), EFKPlist(counter))
-                        cpgfkp = jaktools.EMath.CalcHeading(EFKPlist(counter), EFKPlist(counter + 1))
+                        cpgfkp = jaktools.EMath.CalcHeading(EFKPlist(Math.Min(counter, ForGFKP - 1)), EFKPlist(Math.Min(counter + 1, ForGFKP)))
                     Else
                         Frgfkp = jaktools.EMath.CalcHeading(EFKPlist(counter), EFKPlist(counter + 1))
                         cpgfkp = jaktools.EMath.CalcHeading(EFKPlist(counter), EFKPlist(counter + 1))
@@ -311,7 +311,7 @@ Public Class frmDGN
                 For counter = 0 To ForGFKP Step ERKPprop.Interval
                     If counter > 0 Then
                         Frgfkp = jaktools.EMath.CalcHeading(ERKPlist(counter - 1), ERKPlist(counter))
-                        cpgfkp = jaktools.EMath.CalcHeading(ERKPlist(counter), ERKPlist(counter + 1))
+                        cpgfkp = jaktools.EMath.CalcHeading(ERKPlist(Math.Min(counter, ForGFKP - 1)), ERKPlist(Math.Min(counter + 1, ForGFKP)))
                     Else
                         Frgfkp = jaktools.EMath.CalcHeading(ERKPlist(counter), ERKPlist(counter + 1))
                         cpgfkp = jaktools.EMath.CalcHeading(ERKPlist(counter), ERKPlist(counter + 1))
@@ -345,9 +345,9 @@ Public Class frmDGN
                         TpMarks(indTP).MarkHeading = 0
                     Else
                         ' The truncated start FKP is used as an index into GFKPlist, and the
-                        ' neighbours on both sides are read. It must lie between 1 and LastKP - 1.
+                        ' neighbours on both sides are read; index 0 stands in for -1 at the start.
                         gfkp = Math.Truncate(ActiveRoute.Segments(indTP).StartPoint.FKP)
-                        Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(gfkp - 1), GFKPlist(gfkp))
+                        Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(Math.Max(gfkp - 1, 0)), GFKPlist(Math.Max(gfkp, 1)))
                         cpgfkp = jaktools.EMath.CalcHeading(GFKPlist(gfkp), GFKPlist(gfkp + 1))
                         TpMarks(indTP).MarkHeading = jaktools.EMath.AngleFit2pi(((Frgfkp + cpgfkp) / 2) - Math.PI / 2, True)
                     End If
@@ -374,7 +374,7 @@ Public Class frmDGN
                 If TPprop.IsShapeAlign Then
                     TpMarks(ActiveRoute.SegmentCount).MarkHeading = 0
                 Else
-                    gfkp = Math.Truncate(ActiveRoute.Segments(ActiveRoute.SegmentCount).EndPoint.FKP)
+                    gfkp = Math.Truncate(ActiveRoute.Segments(ActiveRoute.SegmentCount - 1).EndPoint.FKP)
                     Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(gfkp - 1), GFKPlist(gfkp))
                     cpgfkp = jaktools.EMath.CalcHeading(GFKPlist(gfkp), GFKPlist(gfkp + 1))
                     TpMarks(ActiveRoute.SegmentCount).MarkHeading = jaktools.EMath.AngleFit2pi(((Frgfkp + cpgfkp) / 2) - Math.PI / 2, True)
@@ -382,7 +382,7 @@ Public Class frmDGN
                 ' The end mark sits on the end point of the last segment.
                 TpMarks(ActiveRoute.SegmentCount).BasePoint = ActiveRoute.Segments(ActiveRoute.SegmentCount - 1).EndPoint
                 PopulateMark(TPprop, TpMarks(ActiveRoute.SegmentCount))
-                label = "TP" & Format(ActiveRoute.SegmentCount - 1, "00")
+                label = "TP" & Format(ActiveRoute.SegmentCount, "00")
                 If TPprop.IsInfoEnable Then
                     label &= vbLf & FormatNumber(TpMarks(ActiveRoute.SegmentCount).BasePoint.X, TPprop.InfoGdec, True, False, False) & "mE "
                     label &= FormatNumber(TpMarks(ActiveRoute.SegmentCount).BasePoint.Y, TPprop.InfoGdec, True, False, False) & "mN"
@@ -407,13 +407,14 @@ Public Class frmDGN
                 For indTP = 0 To ActiveRoute.SegmentCount - 1
                     If Not ActiveRoute.Segments(indTP).IsLine Then
                         If TPprop.IsShapeAlign Then
-                            TpMarks(indTP).MarkHeading = 0
+                            TpMarks(IndCP).MarkHeading = 0
                         Else
                             gfkp = Math.Truncate(ActiveRoute.Segments(indTP).StartPoint.FKP)
-                            Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(gfkp - 1), GFKPlist(gfkp))
+                            Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(Math.Max(gfkp - 1, 0)), GFKPlist(Math.Max(gfkp, 1)))
                             cpgfkp = jaktools.EMath.CalcHeading(GFKPlist(gfkp), GFKPlist(gfkp + 1))
-                            TpMarks(indTP).MarkHeading = jaktools.EMath.AngleFit2pi(((Frgfkp + cpgfkp) / 2) - Math.PI / 2, True)
+                            TpMarks(IndCP).MarkHeading = jaktools.EMath.AngleFit2pi(((Frgfkp + cpgfkp) / 2) - Math.PI / 2, True)
                         End If
+                        TpMarks(IndCP + 1).MarkHeading = TpMarks(IndCP).MarkHeading
 
                         TpMarks(IndCP).BasePoint = ActiveRoute.Segments(indTP).CenterPoint
                         PopulateMark(TPprop, TpMarks(IndCP))

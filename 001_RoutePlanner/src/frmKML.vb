@@ -61,6 +61,7 @@ Public Class frmKML
         Dim pt As Integer
 
         Dim Pgeo As Point3D, Pxyz As Point3D, Pxyzt As Point3D
+        Dim Wgs84 As New Ellipsoid ' the default ellipsoid is WGS 84
         Dim doc As XDocument
         Dim DocKml As XElement
         Dim eFolder As XElement
@@ -223,10 +224,10 @@ Public Class frmKML
         ' marker, and plain lines get neither.
         For pt = 0 To Me.IndexPoint - 1
             ' Every point goes through the same chain: geographic to XYZ on Ellips, shifted by
-            ' ConvParam, then back to geographic on the same Ellips.
+            ' ConvParam, then back to geographic on WGS 84.
             Pgeo.X = Me.ActRte.Segments(pt).StartPoint.Lon : Pgeo.Y = Me.ActRte.Segments(pt).StartPoint.Lat : Pgeo.Z = 0.0
             Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
-            Pgeo = XYZ2LL(Me.Ellips, Pxyzt)
+            Pgeo = XYZ2LL(Wgs84, Pxyzt)
 
             eFolderTP.Add(New XElement("Placemark"))
             ' Last picks the Placemark that was just added. Each call walks the whole folder, so
@@ -240,7 +241,7 @@ Public Class frmKML
             If Me.ActRte.Segments(pt).IsLine = False Then
                 Pgeo.X = Me.ActRte.Segments(pt).CenterPoint.Lon : Pgeo.Y = Me.ActRte.Segments(pt).CenterPoint.Lat : Pgeo.Z = 0.0
                 Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
-                Pgeo = XYZ2LL(Me.Ellips, Pxyzt)
+                Pgeo = XYZ2LL(Wgs84, Pxyzt)
 
                 eFolderTP.Add(New XElement("Placemark"))
                 eFolderTP.Descendants("Placemark").Last.Add(New XElement("name", "CP" & Format(pt, "00")))
@@ -249,7 +250,7 @@ Public Class frmKML
 
                 Pgeo.X = Me.ActRte.Segments(pt).Ipoint.Lon : Pgeo.Y = Me.ActRte.Segments(pt).Ipoint.Lat : Pgeo.Z = 0.0
                 Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
-                Pgeo = XYZ2LL(Me.Ellips, Pxyzt)
+                Pgeo = XYZ2LL(Wgs84, Pxyzt)
 
                 eFolderTP.Add(New XElement("Placemark"))
                 eFolderTP.Descendants("Placemark").Last.Add(New XElement("name", "IP" & Format(pt, "00")))
@@ -260,7 +261,7 @@ Public Class frmKML
         'TP.end
         Pgeo.X = Me.ActRte.Segments(Me.IndexPoint - 1).EndPoint.Lon : Pgeo.Y = Me.ActRte.Segments(Me.IndexPoint - 1).EndPoint.Lat : Pgeo.Z = 0.0
         Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
-        Pgeo = XYZ2LL(Me.Ellips, Pxyzt)
+        Pgeo = XYZ2LL(Wgs84, Pxyzt)
 
         eFolderTP.Add(New XElement("Placemark"))
         eFolderTP.Descendants("Placemark").Last.Add(New XElement("name", "TP" & Format(Me.IndexPoint, "00")))
@@ -286,7 +287,7 @@ Public Class frmKML
             If (pt Mod 1000 = 0 And pt > 0) Then
                 Pgeo.X = Me.GFKP(pt).Lon : Pgeo.Y = Me.GFKP(pt).Lat : Pgeo.Z = 0.0
                 Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
-                Pgeo = XYZ2LL(Me.Ellips, Pxyzt)
+                Pgeo = XYZ2LL(Wgs84, Pxyzt)
 
                 ' The point that closes a piece gets no trailing space; points inside a piece are
                 ' separated by a single space.
@@ -296,7 +297,7 @@ Public Class frmKML
             Else
                 Pgeo.X = Me.GFKP(pt).Lon : Pgeo.Y = Me.GFKP(pt).Lat : Pgeo.Z = 0.0
                 Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
-                Pgeo = XYZ2LL(Me.Ellips, Pxyzt)
+                Pgeo = XYZ2LL(Wgs84, Pxyzt)
 
                 coordinat = coordinat & RadDeg(Pgeo.X) & "," & RadDeg(Pgeo.Y) & ",0 "
             End If
@@ -326,7 +327,7 @@ Public Class frmKML
         For pt = 0 To Me.MaxGKP Step GFKPprop.Interval
             Pgeo.X = Me.GFKP(pt).Lon : Pgeo.Y = Me.GFKP(pt).Lat : Pgeo.Z = 0.0
             Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
-            Pgeo = XYZ2LL(Me.Ellips, Pxyzt)
+            Pgeo = XYZ2LL(Wgs84, Pxyzt)
 
             '2. bagian ke-3: Placemark
             eFolderGFKP.Add(New XElement("Placemark"))
@@ -342,7 +343,7 @@ Public Class frmKML
         ' Interval, this marker repeats the final one from the loop.
         Pgeo.X = Me.GFKP(Me.MaxGKP).Lon : Pgeo.Y = Me.GFKP(Me.MaxGKP).Lat : Pgeo.Z = 0.0
         Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
-        Pgeo = XYZ2LL(Me.Ellips, Pxyzt)
+        Pgeo = XYZ2LL(Wgs84, Pxyzt)
         eFolderGFKP.Add(New XElement("Placemark"))
         eFolderGFKP.Descendants("Placemark").Last.Add(New XElement("name", "G.F.K.P. " & Format(Me.MaxGKP / 1000, "0.000")))
         eFolderGFKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#GFKP"))
@@ -361,7 +362,7 @@ Public Class frmKML
         For pt = 0 To Me.MaxGKP Step GRKPprop.Interval
             Pgeo.X = Me.GRKP(pt).Lon : Pgeo.Y = Me.GRKP(pt).Lat : Pgeo.Z = 0.0
             Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
-            Pgeo = XYZ2LL(Me.Ellips, Pxyzt)
+            Pgeo = XYZ2LL(Wgs84, Pxyzt)
 
             '2. bagian ke-3: Placemark
             eFolderGRKP.Add(New XElement("Placemark"))
@@ -374,7 +375,7 @@ Public Class frmKML
         ' when MaxGKP is a multiple of Interval.
         Pgeo.X = Me.GRKP(Me.MaxGKP).Lon : Pgeo.Y = Me.GRKP(Me.MaxGKP).Lat : Pgeo.Z = 0.0
         Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
-        Pgeo = XYZ2LL(Me.Ellips, Pxyzt)
+        Pgeo = XYZ2LL(Wgs84, Pxyzt)
         eFolderGRKP.Add(New XElement("Placemark"))
         eFolderGRKP.Descendants("Placemark").Last.Add(New XElement("name", "G.R.K.P. " & Format(Me.MaxGKP / 1000, "0.000")))
         eFolderGRKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#GRKP"))
@@ -393,7 +394,7 @@ Public Class frmKML
         For pt = 0 To Me.MaxEKP Step EFKPprop.Interval
             Pgeo.X = Me.EFKP(pt).Lon : Pgeo.Y = Me.EFKP(pt).Lat : Pgeo.Z = 0.0
             Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
-            Pgeo = XYZ2LL(Me.Ellips, Pxyzt)
+            Pgeo = XYZ2LL(Wgs84, Pxyzt)
             '2. bagian ke-3: Placemark
             eFolderEFKP.Add(New XElement("Placemark"))
             eFolderEFKP.Descendants("Placemark").Last.Add(New XElement("name", "E.F.K.P. " & Format(pt / 1000, "0.000")))
@@ -405,7 +406,7 @@ Public Class frmKML
         ' multiple of EFKPprop.Interval.
         Pgeo.X = Me.EFKP(Me.MaxEKP).Lon : Pgeo.Y = Me.EFKP(Me.MaxEKP).Lat : Pgeo.Z = 0.0
         Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
-        Pgeo = XYZ2LL(Me.Ellips, Pxyzt)
+        Pgeo = XYZ2LL(Wgs84, Pxyzt)
         eFolderEFKP.Add(New XElement("Placemark"))
         eFolderEFKP.Descendants("Placemark").Last.Add(New XElement("name", "E.F.K.P. " & Format(Me.MaxEKP / 1000, "0.000")))
         eFolderEFKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#EFKP"))
@@ -422,7 +423,7 @@ Public Class frmKML
         For pt = 0 To Me.MaxEKP Step ERKPprop.Interval
             Pgeo.X = Me.ERKP(pt).Lon : Pgeo.Y = Me.ERKP(pt).Lat : Pgeo.Z = 0.0
             Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
-            Pgeo = XYZ2LL(Me.Ellips, Pxyzt)
+            Pgeo = XYZ2LL(Wgs84, Pxyzt)
             '2. bagian ke-3: Placemark
             eFolderERKP.Add(New XElement("Placemark"))
             eFolderERKP.Descendants("Placemark").Last.Add(New XElement("name", "E.R.K.P. " & Format(pt / 1000, "0.000")))
@@ -433,7 +434,7 @@ Public Class frmKML
         ' folders.
         Pgeo.X = Me.ERKP(Me.MaxEKP).Lon : Pgeo.Y = Me.ERKP(Me.MaxEKP).Lat : Pgeo.Z = 0.0
         Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
-        Pgeo = XYZ2LL(Me.Ellips, Pxyzt)
+        Pgeo = XYZ2LL(Wgs84, Pxyzt)
         eFolderERKP.Add(New XElement("Placemark"))
         eFolderERKP.Descendants("Placemark").Last.Add(New XElement("name", "E.R.K.P. " & Format(Me.MaxEKP / 1000, "0.000")))
         eFolderERKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#ERKP"))
