@@ -124,6 +124,8 @@ Public Class ExportTests
                        Assert.Equal({8.9990165154, 40.6491085299, 0}, at(folders(0), "TP00"), New RoundedEqual())
                        Assert.Equal({9.0108450256, 40.6536123773, 0}, at(folders(0), "CP01"), New RoundedEqual())
                        Assert.Equal(at(folders(0), "TP00"), at(folders(4), "E.R.K.P. 4.416"), New RoundedEqual())
+                       ' KML colours run alpha, blue, green, red: the ellipsoidal sets are red.
+                       Assert.Equal("ff0000ff", XDocument.Load(kml).Descendants("Style").First(Function(x) CStr(x.Attribute("id")) = "ERKP").Element("LineStyle").Element("color").Value)
                        frm.Close()
                    End Sub)
     End Sub

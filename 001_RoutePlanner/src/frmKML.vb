@@ -458,7 +458,7 @@ Public Class frmKML
     End Sub
 
     ''' <summary>
-    ''' Each result is eight hex digits with alpha ff first, as KML colour elements take. Any name
+    ''' Each result is eight hex digits in KML's order, alpha ff then blue, green, red. Any name
     ''' not listed falls through to Case Else.
     ''' </summary>
     Public Function WebColor(ByVal ColorName As ColorNames) As String
@@ -467,25 +467,25 @@ Public Class frmKML
                 Return "ffffffff"
 
             Case ColorNames.Blue
-                Return "ff0000ff"
+                Return "ffff0000"
 
             Case ColorNames.Green
                 Return "ff00ff00"
 
             Case ColorNames.Red
-                Return "ffff0000"
+                Return "ff0000ff"
 
             Case ColorNames.Yellow
-                Return "ffffff00"
+                Return "ff00ffff"
 
             Case ColorNames.Magenta
                 Return "ffff00ff"
 
             Case ColorNames.Orange
-                Return "ffffa500"
+                Return "ff00a5ff"
 
             Case ColorNames.Cyan
-                Return "ff00ffff"
+                Return "ffffff00"
             Case Else
                 Return "ff000000"
         End Select
