@@ -393,7 +393,8 @@ Partial Class frmMain
         'TsLblKPDCC
         '
         Me.TsLblKPDCC.Name = "TsLblKPDCC"
-        Me.TsLblKPDCC.Size = New System.Drawing.Size(89, 36)
+        Me.TsLblKPDCC.AutoSize = False
+        Me.TsLblKPDCC.Size = New System.Drawing.Size(200, 36)
         Me.TsLblKPDCC.Text = "TsLblKPDCC"
         '
         'Menu0
