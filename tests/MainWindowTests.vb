@@ -76,12 +76,24 @@ Public Class MainWindowTests
                        ' The drawing panel accepts the drop as the window does.
                        Invoke(frm.dwgPanel, "OnDragEnter", enter)
                        Assert.Equal(DragDropEffects.Link, enter.Effect)
-                       Invoke(frm, "frmMain_DragDrop", frm.dwgPanel, New DragEventArgs(data, 0, 0, 0, DragDropEffects.All, DragDropEffects.Link))
+                       Dim drop As Func(Of String, List(Of String)) = Function(text) Answering(Sub() Invoke(frm, "frmMain_DragDrop", frm.dwgPanel, New DragEventArgs(New DataObject(DataFormats.FileDrop, {TempFile(text)}), 0, 0, 0, DragDropEffects.All, DragDropEffects.Link)))
+                       Assert.Empty(drop(Example))
                        Assert.True(Field(Of Class_Route)(frm, "ActiveRoute").IsRouteLoaded)
                        Assert.Equal(4415, Field(Of RoutePointInfo())(frm, "GFKPlist").Length)
                        Dim mpp As Double = Field(Of Double)(frm, "mpp")
                        Assert.True(mpp > 0 And mpp < 100)
                        Assert.NotNull(frm.dwgPanel.BackgroundImage)
+                       Assert.True(frm.tsItemExpDGN.Enabled)
+                       ' Under master geodesy the dropped route gets its own ellipsoidal KPs, as on Import.
+                       Answering(Sub() Click(frm, "tsMastDefine_Click"), OkAnswer(), OkAnswer(), OkAnswer())
+                       Assert.Empty(drop("600000,4600000|601000,4600000"))
+                       Dim ef() As RoutePointInfo = Field(Of RoutePointInfo())(frm, "EFKPlist")
+                       Assert.Equal(600000.0, ef(0).X)
+                       Assert.Equal(Field(Of Class_Route)(frm, "ActiveRoute").Segments(0).StartPoint.Lat, ef(0).Lat)
+                       Assert.True(ef(0).Lat > 0.7 And frm.cbEFKPactive.Enabled)
+                       ' A file that does not parse leaves nothing to draw or export, as a bad Import does.
+                       Assert.Equal({"Error in parsing the file."}, drop("no route here"))
+                       Assert.False(frm.tsItemExports.Enabled Or frm.pbTPset.Visible Or frm.pbEFKPset.Visible)
                        frm.Close()
                    End Sub)
     End Sub

@@ -135,6 +135,26 @@ Public Class frmMain
                 RouteRange.RangeY = ActiveRoute.RangeY
                 IsGFKPAvail = ComputeGridKPs(ActiveRoute, GFKPlist, GRKPlist)
                 IsGRKPAvail = IsGFKPAvail
+                ' As Import does, the ellipsoidal KPs of the new route come from frmProjConv.
+                If IsMastDef = True Then
+                    IsEFKPAvail = False
+                    IsERKPAvail = False
+                    If IsGFKPAvail = True Then
+                        Dim ConvProj As New frmProjConv(ActiveRoute, ActiveProjParams, ActiveEllipsoid,
+                                         GFKPlist, GRKPlist, EFKPlist, ERKPlist)
+                        If ConvProj.ShowDialog = System.Windows.Forms.DialogResult.OK Then
+                            ActiveRoute = ConvProj.ActiveRoute
+                            GFKPlist = ConvProj.GridForwardKps
+                            GRKPlist = ConvProj.GridReverseKps
+                            EFKPlist = ConvProj.EllipsoidicForwardKps
+                            ERKPlist = ConvProj.EllipsoidicReverseKps
+                            IsEFKPAvail = True
+                            IsERKPAvail = True
+                        Else
+                            MessageBox.Show("Error in evaluate the route.", "Warning!", MessageBoxButtons.OK)
+                        End If
+                    End If
+                End If
                 ' Set the centre of the view and the Metre Per Pixel (mpp)
                 SetCenter(ViewRange, dwgPanel.Width, dwgPanel.Height, centralcoord, RouteRange)
                 mpp = SetMPP(ViewRange, RouteRange)
@@ -147,7 +167,7 @@ Public Class frmMain
                 pbTPset.Visible = True
                 tsItemExports.Enabled = True
                 tsItemExpTxt.Enabled = True
-                tsItemExpTxt.Enabled = True
+                tsItemExpDGN.Enabled = True
                 Dim bm As New Bitmap(dwgPanel.Width, dwgPanel.Height)
                 'Draw the route
                 If DrawRoute(bm, ViewRange, mpp, ActiveRoute, TPprop, GFKPlist, FwdKPprop, GRKPlist, RevKPprop,
@@ -163,6 +183,7 @@ Public Class frmMain
             Else
                 MessageBox.Show("Error in parsing the file.", "Warning!", MessageBoxButtons.OK)
             End If
+            UpdateButtons()
         End If
     End Sub ' FINE DragDrop
 
@@ -367,7 +388,7 @@ Public Class frmMain
                 pbTPset.Visible = True
                 tsItemExports.Enabled = True
                 tsItemExpTxt.Enabled = True
-                tsItemExpTxt.Enabled = True
+                tsItemExpDGN.Enabled = True
                 Dim bm As New Bitmap(dwgPanel.Width, dwgPanel.Height)
                 'Draw the route
                 If DrawRoute(bm, ViewRange, mpp, ActiveRoute, TPprop, GFKPlist, FwdKPprop, GRKPlist, RevKPprop,
@@ -1310,6 +1331,10 @@ Public Class frmMain
                 tsItemExpTxt.Enabled = False
                 tsItemExpDGN.Enabled = False
                 tsItemExpKML.Enabled = False
+                cbEFKPactive.Enabled = False
+                cbERKPactive.Enabled = False
+                pbEFKPset.Visible = False
+                pbERKPset.Visible = False
             End If
         End If
     End Sub
