@@ -46,6 +46,8 @@ Public Class GeodesyTests
         Assert.Equal(53.876753243648, MathFunctions.RadDeg(a1), 0.000001)
         Assert.Equal(-124.696620026116, MathFunctions.RadDeg(a2), 0.000001)
         Assert.Equal(0.0, GeoFunction.EllDistance(New Ellipsoid, p1, p1, a1, a2))
+        ' A 1 m east-west step, as frmProjConv sums along arcs
+        Assert.Equal(0.998772829, GeoFunction.EllDistance(New Ellipsoid, P(MathFunctions.DegRad(9), MathFunctions.DegRad(40.6)), P(MathFunctions.DegRad(9.0000118), MathFunctions.DegRad(40.6)), a1, a2), 0.000000001)
     End Sub
 
     <Fact>

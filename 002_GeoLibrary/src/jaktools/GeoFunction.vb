@@ -123,7 +123,7 @@ Namespace Global.jaktools
                 lambdaOld = lambda
                 lambda = L + (1 - C) * f * sinAlpha * (sigma + C * sinSigma * (cos2SigmaM + C * cosSigma * (-1 + 2 * cos2SigmaM ^ 2)))
                 iter += 1
-            Loop While Math.Abs(lambda - lambdaOld) > 0.000000000001 And iter < 200
+            Loop While Math.Abs(lambda - lambdaOld) > 0.000000000001 * Math.Abs(lambda) And iter < 200
 
             Dim uSq As Double = cos2Alpha * (a ^ 2 - b ^ 2) / b ^ 2
             Dim AA As Double = 1 + uSq / 16384 * (4096 + uSq * (-768 + uSq * (320 - 175 * uSq)))
