@@ -1,6 +1,3 @@
-Imports RoutePlanner
-Imports System.Text.RegularExpressions
-
 ''' <summary>
 ''' Exports > To Text File, To KML file and To DGN File, run through the main window on the example
 ''' route, reading back the file each writes.

@@ -1,5 +1,3 @@
-Imports RoutePlanner
-
 ''' <summary>
 ''' File > Master Geodesy as a user runs it: Define, View, Load and Save, and the ellipsoidal KPs
 ''' that frmProjConv computes for the route.

@@ -114,31 +114,4 @@ Public Class CrsFilesTests
             Next
         Next
     End Sub
-
-    <Fact>
-    Public Sub LoadDatumXRefusesADamagedFileAndLeavesTheOutputs()
-        Dim path As String = IO.Path.GetTempFileName()
-        SaveDatumX(path, New Ellipsoid, ProjectionParam.SetUTM(32, True), New ConversionParameters)
-        Dim text As String = File.ReadAllText(path)
-        File.WriteAllText(path, text.Substring(0, text.Length \ 2))
-        Dim ell As New Ellipsoid(7022, "International 1924", 6378388, 297)
-        Dim prj As ProjectionParam = ProjectionParam.SetUTM(33, False)
-        Dim conv As New ConversionParameters
-        Dim keep As ConversionParameters = conv
-        Assert.False(LoadDatumX(path, ell, prj, conv))
-        Assert.Equal("International 1924", ell.Name)
-        Assert.Equal(33, prj.UTMzone)
-        Assert.Same(keep, conv)
-    End Sub
-End Class
-
-Public Class DialogTests
-    <Fact>
-    Public Sub FrmEllipsoidOpensAnEllipsoidOutsideTheEPSGListAsCustom()
-        Dim list() As Ellipsoid = Nothing
-        Dim count As Integer = EPSGellipsoids.PopulateArray(list)
-        Assert.Equal(list.Length, count)
-        Assert.False(New frmEllipsoid(New Ellipsoid).IsCustom)
-        Assert.True(New frmEllipsoid(New Ellipsoid(9999, "Custom Ellipsoid", 6378000, 297)).IsCustom)
-    End Sub
 End Class

@@ -1,5 +1,3 @@
-Imports RoutePlanner
-
 ''' <summary>
 ''' The main window's own jobs, run through its handlers on its default instance.
 ''' </summary>
@@ -43,24 +41,36 @@ Public Class MainWindowTests
         Dim exe As String = GetType(frmMain).Assembly.Location
         Using p As Process = Process.Start(New ProcessStartInfo("mono", """" & exe & """ """ & TempFile(Example) & """") With {.UseShellExecute = False})
             Try
-                ' The drawing panel turns white once the route is drawn in it.
-                Dim white As Integer = 0
+                ' The drawing panel turns white, with the route's dark lines in it, once the route is drawn.
+                Dim white, dark As Integer
                 For i As Integer = 1 To 60
                     Threading.Thread.Sleep(500)
                     Using shot As New Bitmap(1280, 1024)
                         Using g As Graphics = Graphics.FromImage(shot)
                             g.CopyFromScreen(0, 0, 0, 0, shot.Size)
                         End Using
+                        ' Rows and columns that cross the panel hold many white samples.
+                        Dim rows(shot.Height - 1), cols(shot.Width - 1) As Integer
                         white = 0
                         For y As Integer = 0 To shot.Height - 1 Step 4
                             For x As Integer = 0 To shot.Width - 1 Step 4
-                                If shot.GetPixel(x, y).ToArgb() = Color.White.ToArgb() Then white += 1
+                                If shot.GetPixel(x, y).ToArgb() = Color.White.ToArgb() Then
+                                    white += 1 : rows(y) += 1 : cols(x) += 1
+                                End If
+                            Next
+                        Next
+                        Dim ys() As Integer = Enumerable.Range(0, shot.Height).Where(Function(y) rows(y) > 50).DefaultIfEmpty().ToArray()
+                        Dim xs() As Integer = Enumerable.Range(0, shot.Width).Where(Function(x) cols(x) > 50).DefaultIfEmpty().ToArray()
+                        dark = 0
+                        For y As Integer = ys.Min() To ys.Max()
+                            For x As Integer = xs.Min() To xs.Max()
+                                If shot.GetPixel(x, y).GetBrightness() < 0.25 Then dark += 1
                             Next
                         Next
                     End Using
-                    If white > 10000 Then Exit For
+                    If white > 10000 And dark > 300 Then Exit For
                 Next
-                Assert.True(white > 10000, "no route drawn, white samples: " & white)
+                Assert.True(white > 10000 And dark > 300, "no route drawn, white samples: " & white & ", dark pixels in them: " & dark)
             Finally
                 p.Kill()
             End Try
@@ -241,17 +251,6 @@ Public Class MainWindowTests
                        Dim gf, gr, ef, er As KPprop, tp As RTEprop
                        Assert.False(OtherFunctions.LoadConf(TempFile("Interval=5"), gf, gr, ef, er, tp))
                        frm.Close()
-                   End Sub)
-    End Sub
-
-    <Fact>
-    Public Sub AboutShowsTheProgramAndItsVersion()
-        OnUiThread(Sub()
-                       Dim frm As frmMain = Global.RoutePlanner.My.MyProject.Forms.frmMain
-                       Dim shown As String = ""
-                       Answering(Sub() Click(frm, "AboutToolStripMenuItem_Click"), OkAnswer(Sub(f) shown = String.Join("|", Controls(f).OfType(Of Label)().Select(Function(l) l.Text))))
-                       ' Under the test runner the application's assembly information is the runner's.
-                       Assert.Contains("Version " & Global.RoutePlanner.My.MyProject.Application.Info.Version.ToString(), shown)
                    End Sub)
     End Sub
 

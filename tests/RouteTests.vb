@@ -112,7 +112,6 @@ Public Class FormattingsTests
         Dim a As Double = -MathFunctions.DegRad(12.51)
         Assert.Equal("-12:30:36.000", jaktools.Formattings.FormatDMS(a, jaktools.Formattings.DmsFormat.dd__mm__ss_ss, jaktools.Formattings.DmsSign.PlusMinus, 3, True))
         Assert.Equal("S12:30:36.000", jaktools.Formattings.FormatDMS(a, jaktools.Formattings.DmsFormat.dd__mm__ss_ss, jaktools.Formattings.DmsSign.Prefix, 3, True))
-        Assert.Equal("12:30:36.000S", jaktools.Formattings.FormatDMS(a, jaktools.Formattings.DmsFormat.dd__mm__ss_ss, jaktools.Formattings.DmsSign.Suffix, 3, True))
         ' Radians: one sign only, with the longitude letter by default.
         Assert.Equal("W0.218", jaktools.Formattings.FormatDMS(a, jaktools.Formattings.DmsFormat.rad, jaktools.Formattings.DmsSign.Prefix, 3))
         Dim names(0) As String

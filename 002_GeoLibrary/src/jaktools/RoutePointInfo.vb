@@ -1,16 +1,23 @@
+Imports midPoint = RoutePlanner.wayPoint.midPoint
+Imports ExtMath = ExtendedMath.Math
+
 Namespace Global.jaktools
+''' <summary>
+''' Struktura zawierajaca dane fizyczne punktu trasy
+''' </summary>
+Public Structure RoutePointInfo
     ''' <summary>
-    ''' A point of the route: grid position, forward and reverse KPs (metres), geographic position
-    ''' (radians) and ellipsoidal forward and reverse KPs (metres).
+    ''' Dim in a Structure means Public, and assigning a PointInfo copies all nine fields, so
+    ''' changing a copy leaves the original unchanged.
     ''' </summary>
-    Public Structure RoutePointInfo
-        Public X As Double
-        Public Y As Double
-        Public FKP As Double
-        Public RKP As Double
-        Public Lat As Double
-        Public Lon As Double
-        Public EllFKP As Double
-        Public EllRKP As Double
-    End Structure
+    Dim X As Double 'współrzędna pozioma
+    Dim Y As Double 'współrzędna pionowa
+    Dim FKP As Double ' numer kilometr przod
+    Dim RKP As Double ' numer kilometr wstecz
+    Dim Hdg As Double ' kierunek stycznej
+    Dim Lat As Double ' szerokosc geograficzna
+    Dim Lon As Double ' dlugosc geograficzna
+    Dim EllFKP As Double ' numer kilometra elipsoidalny przod
+    Dim EllRKP As Double ' numer kilometra elipsoidalny wstecz
+End Structure
 End Namespace
