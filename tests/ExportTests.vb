@@ -121,8 +121,22 @@ Public Class ExportTests
                        Assert.Equal({8.9990165154, 40.6491085299, 0}, at(folders(0), "TP00"), New RoundedEqual())
                        Assert.Equal({9.0108450256, 40.6536123773, 0}, at(folders(0), "CP01"), New RoundedEqual())
                        Assert.Equal(at(folders(0), "TP00"), at(folders(4), "E.R.K.P. 4.416"), New RoundedEqual())
-                       ' KML colours run alpha, blue, green, red: the ellipsoidal sets are red.
-                       Assert.Equal("ff0000ff", XDocument.Load(kml).Descendants("Style").First(Function(x) CStr(x.Attribute("id")) = "ERKP").Element("LineStyle").Element("color").Value)
+                       ' KML colours run alpha, blue, green, red: the ellipsoidal sets are red, the route black.
+                       Dim color As Func(Of String, String) = Function(id) XDocument.Load(kml).Descendants("Style").First(Function(x) CStr(x.Attribute("id")) = id).Element("LineStyle").Element("color").Value
+                       Assert.Equal("ff0000ff", color("ERKP"))
+                       Assert.Equal("ff000000", color("Route"))
+                       ' Where a comma is the decimal separator, the coordinates still take a point.
+                       Dim commaKml As String = TempFile(Nothing, ".kml")
+                       Globalization.CultureInfo.DefaultThreadCurrentCulture = New Globalization.CultureInfo("it-IT")
+                       Try
+                           Answering(Sub() Click(frm, "tsItemExpKML_Click"), FileAnswer(commaKml))
+                       Finally
+                           Globalization.CultureInfo.DefaultThreadCurrentCulture = Nothing
+                       End Try
+                       Assert.Equal(at(folders(0), "TP00"), at(XDocument.Load(commaKml).Root.Element("Document").Element("Folder"), "TP00"))
+                       ' An export that throws, here with no KP lists, says so.
+                       Dim broken As New frmKML With {.ActRte = Field(Of Class_Route)(frm, "ActiveRoute")}
+                       Assert.StartsWith("KML export failed", Answering(Sub() broken.ShowDialog()).Single())
                        frm.Close()
                    End Sub)
     End Sub
@@ -189,6 +203,9 @@ Public Class ExportTests
                        Dim staffs As String() = records.Where(Function(r) r.StartsWith("LINE level=""Forward KP""")).ToArray()
                        Assert.Equal("LINE level=""Forward KP"" color=0 weight=0 style=""0"" start=502900,4501900,0 end=502900,4501825,0", staffs(2))
                        Assert.Equal(staffs(2), staffs(3))
+                       ' A turn across east, between legs heading ±0.93 rad, keeps the mark at 0 − π/2.
+                       Answering(Sub() Click(frm, "tsItemImport_Click"), FileAnswer(TempFile("500000,4500000|500600,4499200|501200,4500000")))
+                       Assert.Equal(3 * Math.PI / 2, Angle(DgnExported(frm, "CheckBox5"), "TP01"), 6)
                        frm.Close()
                    End Sub)
     End Sub

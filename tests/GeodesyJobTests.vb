@@ -38,6 +38,9 @@ Public Class GeodesyJobTests
                            Next
                        Next
                        Assert.True(changed > 0)
+                       ' A step that throws, here on grid lists shorter than the route, fails the conversion.
+                       Dim few(1) As RoutePointInfo
+                       Assert.Equal(DialogResult.Abort, New frmProjConv(Field(Of Class_Route)(frm, "ActiveRoute"), ProjectionParam.SetUTM(32, True), New Ellipsoid, few, few, Nothing, Nothing).ShowDialog())
                        frm.Close()
                    End Sub)
     End Sub
@@ -90,6 +93,11 @@ Public Class GeodesyJobTests
                        Assert.StartsWith("Geodetic parameters are defined.", shown)
                        Assert.Contains("Ellipsoid: " & Field(Of Ellipsoid)(frm, "ActiveEllipsoid").Name, shown)
                        Assert.Contains("Zone: 32 North", shown)
+                       ' Settings loaded with no route leave KML export off: there are no ellipsoidal KPs.
+                       Dim cfg As String = TempFile(Nothing, ".rpcfg")
+                       Answering(Sub() Click(frm, "btSaveCFG_Click"), FileAnswer(cfg))
+                       Answering(Sub() Click(frm, "btLoad_Click"), FileAnswer(cfg))
+                       Assert.False(frm.tsItemExpKML.Enabled)
                        frm.Close()
                    End Sub)
     End Sub

@@ -23,8 +23,10 @@ Module DGNFunctions
                         Dim _keyExeCAD As RegistryKey
                         _keyExeCAD = Registry.LocalMachine.OpenSubKey((("SOFTWARE\\Wow6432Node\\Bentley\\Microstation\\" & ExeCAD)))
                         WorkSpacePath = CStr(_keyExeCAD.GetValue("WorkspacePath"))
+                        _keyExeCAD.Close()
                     End If
                 Next
+                _KeyClassesRoot.Close()
 
                 ' Directory.Exists returns False for Nothing, an empty string or a missing folder,
                 ' so True means WorkSpacePath points at an existing directory.
@@ -47,8 +49,10 @@ Module DGNFunctions
                         Dim _keyExeCAD As RegistryKey
                         _keyExeCAD = Registry.LocalMachine.OpenSubKey((("SOFTWARE\\Bentley\\Microstation\\" & ExeCAD)))
                         WorkSpacePath = CStr(_keyExeCAD.GetValue("WorkspacePath"))
+                        _keyExeCAD.Close()
                     End If
                 Next
+                _KeyClassesRoot.Close()
 
                 If IO.Directory.Exists(WorkSpacePath) Then
                     Return True

@@ -63,8 +63,8 @@ Module PreviewFunctions
                     AngleRad1 = EMath.CalcHeading(GfKps(OldKPindex), GfKps(OldKPindex + 1)) 'angle outgoing 
                     ' The mark faces along the mean of the incoming and outgoing headings, turned
                     ' back by π/2. Example: incoming 0 and outgoing π/2 give π/4 − π/2, fitted to
-                    ' 7π/4.
-                    Tpvertex.MarkHeading = AngleFit2pi((AngleRad0 + AngleRad1) / 2 - Math.PI / 2, True)
+                    ' 7π/4. The mean lies half way along the turn, so 7π/4 and π/4 give 0.
+                    Tpvertex.MarkHeading = AngleFit2pi(AngleRad0 + (AngleFit2pi(AngleRad1 - AngleRad0 + Math.PI, True) - Math.PI) / 2 - Math.PI / 2, True)
                 Else
                     Tpvertex.MarkHeading = 0
                 End If
@@ -219,6 +219,7 @@ Module PreviewFunctions
                         MyDwg.ResetTransform()
                     End If
                 End If
+                tVfont.Dispose()
                 'end draw TP symbol
             Else
                 ' Plain mode is used when the TP option is off. It draws fixed 10-pixel bold
@@ -258,6 +259,7 @@ Module PreviewFunctions
                     MyDwg.FillEllipse(Brushes.Red, ThisCP.X - 3, ThisCP.Y - 3, 7, 7)
                     MyDwg.DrawString(IpLabel, tVfont2, Brushes.Red, ThisCP)
                 End If
+                tVfont2.Dispose()
             End If
         Next
 
@@ -295,7 +297,7 @@ Module PreviewFunctions
                 'calculate angle of Local Tangent
                 AngleRad0 = EMath.CalcHeading(GfKps(OldKPindex - 1), GfKps(OldKPindex)) 'angle incoming
                 AngleRad1 = EMath.CalcHeading(GfKps(OldKPindex), GfKps(OldKPindex + 1)) 'angle outgoing 
-                Tpvertex.MarkHeading = AngleFit2pi((AngleRad0 + AngleRad1) / 2 - Math.PI / 2, True)
+                Tpvertex.MarkHeading = AngleFit2pi(AngleRad0 + (AngleFit2pi(AngleRad1 - AngleRad0 + Math.PI, True) - Math.PI) / 2 - Math.PI / 2, True)
             Else
                 Tpvertex.MarkHeading = 0
             End If
@@ -320,6 +322,7 @@ Module PreviewFunctions
             End If
             If tVfont.Size > 1 Then MyDwg.DrawString(TheCrc, tVfont, VrepBrush, 0, TextOffset)
             MyDwg.ResetTransform()
+            tVfont.Dispose()
         Else
             TheCrc = "TP" & Format(Route.SegmentCount, "00")
             tVfont2 = New Font("Microsoft Sans Serif", 10, FontStyle.Bold, GraphicsUnit.Pixel)
@@ -327,6 +330,7 @@ Module PreviewFunctions
             TLoc.Y = CInt((-(Route.Segments(Route.SegmentCount - 1).EndPoint.Y - BmpRange.Ymax)) / BmpMpP)
             MyDwg.FillEllipse(Brushes.Black, TLoc.X - 3, TLoc.Y - 3, 7, 7)
             MyDwg.DrawString(TheCrc, tVfont2, Brushes.Black, TLoc.X + 2, TLoc.Y)
+            tVfont2.Dispose()
         End If
 
         ' Segments are drawn after all marks and labels, so the route line lies on top of them.
@@ -377,6 +381,7 @@ Module PreviewFunctions
                 CrvCtrl.Height = CInt(CurveRadiousMpp * 2 / BmpMpP)
                 MyDwg.DrawArc(RteColor, CrvCtrl, CSng(RadDeg(adfAngleRad1)), CSng(RadDeg(SegmAngle)))
             End If
+            RteColor.Dispose()
         Next KPindex
 
         'draw KP flags
@@ -395,6 +400,8 @@ Module PreviewFunctions
         End If
 
         theLine.Dispose()
+        VrepPen.Dispose()
+        VrepBrush.Dispose()
         MyDwg.Dispose()
         Return True
     End Function
@@ -612,7 +619,7 @@ Module PreviewFunctions
                 DummyText0 = DummyText0 & vbCrLf & FormatNumber(123456.1234, prop.InfoGdec) & "mE "
                 DummyText0 = DummyText0 & FormatNumber(1234567.1234, prop.InfoGdec) & "mN"
                 DummyText0 = DummyText0 & vbCrLf & FormatDMS(23.2342351, prop.InfoEformat, prop.InfoEsign, prop.InfoEdec, False)
-                DummyText0 = DummyText0 & vbCrLf & FormatDMS(47.235245, prop.InfoEformat, prop.InfoEsign, prop.InfoEdec, True)
+                DummyText0 = DummyText0 & " " & FormatDMS(47.235245, prop.InfoEformat, prop.InfoEsign, prop.InfoEdec, True)
                 DummyText0 = DummyText0 & vbCrLf & "FKP:12.123 RKP:12.123"
                 DummyText0 = DummyText0 & vbCrLf & "EFKP:12.123 ERKP:12.123"
                 ' The width allows for the shape, a gap of half a font size, and about 28, 24 or 4

@@ -66,8 +66,10 @@ Module ProjFunctions
             EfKpArray = PrjF.EllipsoidicForwardKps
             ErKpArray = PrjF.EllipsoidicReverseKps
             RefRoute = PrjF.ActiveRoute
+            PrjF.Dispose()
             Return True
         End If
+        PrjF.Dispose()
         Return False
     End Function
 

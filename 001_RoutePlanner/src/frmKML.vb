@@ -16,11 +16,11 @@ Public Class frmKML
     Public ActRte As jaktools.Class_Route
     
     ''' <summary>
-    ''' Closing is refused until DialogResult is OK, and only RunWorkerCompleted sets OK, so the
-    ''' window cannot be closed while the export is running.
+    ''' Closing is refused until DialogResult is OK or Abort, and only RunWorkerCompleted sets
+    ''' them, so the window cannot be closed while the export is running.
     ''' </summary>
     Private Sub frmKML_FormClosing(sender As Object, e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If Me.DialogResult = Windows.Forms.DialogResult.OK Then
+        If Me.DialogResult = Windows.Forms.DialogResult.OK Or Me.DialogResult = Windows.Forms.DialogResult.Abort Then
             e.Cancel = False
         Else
             e.Cancel = True
@@ -62,6 +62,8 @@ Public Class frmKML
 
         Dim Pgeo As Point3D, Pxyz As Point3D, Pxyzt As Point3D
         Dim Wgs84 As New Ellipsoid ' the default ellipsoid is WGS 84
+        ' Coordinates always take a point as decimal separator, since a comma separates them.
+        Dim inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
         Dim doc As XDocument
         Dim DocKml As XElement
         Dim eFolder As XElement
@@ -236,7 +238,7 @@ Public Class frmKML
             eFolderTP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#Points"))
             ' KML coordinates are longitude, then latitude, then altitude, with altitude fixed at
             ' 0.
-            eFolderTP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X) & "," & RadDeg(Pgeo.Y) & ",0")))
+            eFolderTP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0")))
 
             If Me.ActRte.Segments(pt).IsLine = False Then
                 Pgeo.X = Me.ActRte.Segments(pt).CenterPoint.Lon : Pgeo.Y = Me.ActRte.Segments(pt).CenterPoint.Lat : Pgeo.Z = 0.0
@@ -246,7 +248,7 @@ Public Class frmKML
                 eFolderTP.Add(New XElement("Placemark"))
                 eFolderTP.Descendants("Placemark").Last.Add(New XElement("name", "CP" & Format(pt, "00")))
                 eFolderTP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#Points"))
-                eFolderTP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X) & "," & RadDeg(Pgeo.Y) & ",0")))
+                eFolderTP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0")))
 
                 Pgeo.X = Me.ActRte.Segments(pt).Ipoint.Lon : Pgeo.Y = Me.ActRte.Segments(pt).Ipoint.Lat : Pgeo.Z = 0.0
                 Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
@@ -255,7 +257,7 @@ Public Class frmKML
                 eFolderTP.Add(New XElement("Placemark"))
                 eFolderTP.Descendants("Placemark").Last.Add(New XElement("name", "IP" & Format(pt, "00")))
                 eFolderTP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#Points"))
-                eFolderTP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X) & "," & RadDeg(Pgeo.Y) & ",0")))
+                eFolderTP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0")))
             End If
         Next pt
         'TP.end
@@ -266,7 +268,7 @@ Public Class frmKML
         eFolderTP.Add(New XElement("Placemark"))
         eFolderTP.Descendants("Placemark").Last.Add(New XElement("name", "TP" & Format(Me.IndexPoint, "00")))
         eFolderTP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#Points"))
-        eFolderTP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X) & "," & RadDeg(Pgeo.Y) & ",0")))
+        eFolderTP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0")))
 
         BgwExport.ReportProgress(10)
 
@@ -281,8 +283,9 @@ Public Class frmKML
         Dim eLineStringRte As XElement
         Dim coordinat As String = ""
         Dim cou As Integer = 0
-        ' The line is cut into several LineStrings at every 1000th point after 0. With MaxGKP =
-        ' 2500, the pieces hold points 0 to 1000, 1001 to 2000 and 2001 to 2500.
+        ' The line is cut into several LineStrings at every 1000th point after 0, which also
+        ' starts the next piece. With MaxGKP = 2500, the pieces hold points 0 to 1000, 1000 to
+        ' 2000 and 2000 to 2500.
         For pt = 0 To Me.MaxGKP
             If (pt Mod 1000 = 0 And pt > 0) Then
                 Pgeo.X = Me.GFKP(pt).Lon : Pgeo.Y = Me.GFKP(pt).Lat : Pgeo.Z = 0.0
@@ -291,21 +294,21 @@ Public Class frmKML
 
                 ' The point that closes a piece gets no trailing space; points inside a piece are
                 ' separated by a single space.
-                coordinat = coordinat & RadDeg(Pgeo.X) & "," & RadDeg(Pgeo.Y) & ",0"
+                coordinat = coordinat & RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0"
                 eMulti.Add(New XElement("LineString", New XElement("coordinates", coordinat)))
-                coordinat = ""
+                coordinat = RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0 "
             Else
                 Pgeo.X = Me.GFKP(pt).Lon : Pgeo.Y = Me.GFKP(pt).Lat : Pgeo.Z = 0.0
                 Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
                 Pgeo = XYZ2LL(Wgs84, Pxyzt)
 
-                coordinat = coordinat & RadDeg(Pgeo.X) & "," & RadDeg(Pgeo.Y) & ",0 "
+                coordinat = coordinat & RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0 "
             End If
 
 
         Next pt
         ' This adds the remaining points. When MaxGKP is an exact multiple of 1000, this
-        ' LineString is written with empty coordinates.
+        ' LineString holds only that last point.
         eMulti.Add(New XElement("LineString", New XElement("coordinates", coordinat)))
         ePlacemarkRte.Add(eMulti)
 
@@ -335,7 +338,7 @@ Public Class frmKML
             ' "G.F.K.P. 2.500".
             eFolderGFKP.Descendants("Placemark").Last.Add(New XElement("name", "G.F.K.P. " & Format(pt / 1000, "0.000")))
             eFolderGFKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#GFKP"))
-            eFolderGFKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X) & "," & RadDeg(Pgeo.Y) & ",0")))
+            eFolderGFKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0")))
         Next pt
 
 
@@ -347,7 +350,7 @@ Public Class frmKML
         eFolderGFKP.Add(New XElement("Placemark"))
         eFolderGFKP.Descendants("Placemark").Last.Add(New XElement("name", "G.F.K.P. " & Format(Me.MaxGKP / 1000, "0.000")))
         eFolderGFKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#GFKP"))
-        eFolderGFKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X) & "," & RadDeg(Pgeo.Y) & ",0")))
+        eFolderGFKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0")))
 
         eFolder.Add(eFolderGFKP)
         BgwExport.ReportProgress(40)
@@ -368,7 +371,7 @@ Public Class frmKML
             eFolderGRKP.Add(New XElement("Placemark"))
             eFolderGRKP.Descendants("Placemark").Last.Add(New XElement("name", "G.R.K.P. " & Format(pt / 1000, "0.000")))
             eFolderGRKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#GRKP"))
-            eFolderGRKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X) & "," & RadDeg(Pgeo.Y) & ",0")))
+            eFolderGRKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0")))
         Next pt
 
         ' This adds the closing marker at MaxGKP, with the same repeat as the forward grid folder
@@ -379,7 +382,7 @@ Public Class frmKML
         eFolderGRKP.Add(New XElement("Placemark"))
         eFolderGRKP.Descendants("Placemark").Last.Add(New XElement("name", "G.R.K.P. " & Format(Me.MaxGKP / 1000, "0.000")))
         eFolderGRKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#GRKP"))
-        eFolderGRKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X) & "," & RadDeg(Pgeo.Y) & ",0")))
+        eFolderGRKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0")))
 
         eFolder.Add(eFolderGRKP)
 
@@ -399,7 +402,7 @@ Public Class frmKML
             eFolderEFKP.Add(New XElement("Placemark"))
             eFolderEFKP.Descendants("Placemark").Last.Add(New XElement("name", "E.F.K.P. " & Format(pt / 1000, "0.000")))
             eFolderEFKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#EFKP"))
-            eFolderEFKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X) & "," & RadDeg(Pgeo.Y) & ",0")))
+            eFolderEFKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0")))
         Next pt
 
         ' This adds the closing EFKP marker, which repeats the last loop marker when MaxEKP is a
@@ -410,7 +413,7 @@ Public Class frmKML
         eFolderEFKP.Add(New XElement("Placemark"))
         eFolderEFKP.Descendants("Placemark").Last.Add(New XElement("name", "E.F.K.P. " & Format(Me.MaxEKP / 1000, "0.000")))
         eFolderEFKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#EFKP"))
-        eFolderEFKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X) & "," & RadDeg(Pgeo.Y) & ",0")))
+        eFolderEFKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0")))
 
         eFolder.Add(eFolderEFKP)
         BgwExport.ReportProgress(80)
@@ -428,7 +431,7 @@ Public Class frmKML
             eFolderERKP.Add(New XElement("Placemark"))
             eFolderERKP.Descendants("Placemark").Last.Add(New XElement("name", "E.R.K.P. " & Format(pt / 1000, "0.000")))
             eFolderERKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#ERKP"))
-            eFolderERKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X) & "," & RadDeg(Pgeo.Y) & ",0")))
+            eFolderERKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0")))
         Next pt
         ' This adds the closing ERKP marker at MaxEKP, with the same repeat rule as the other
         ' folders.
@@ -438,7 +441,7 @@ Public Class frmKML
         eFolderERKP.Add(New XElement("Placemark"))
         eFolderERKP.Descendants("Placemark").Last.Add(New XElement("name", "E.R.K.P. " & Format(Me.MaxEKP / 1000, "0.000")))
         eFolderERKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#ERKP"))
-        eFolderERKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X) & "," & RadDeg(Pgeo.Y) & ",0")))
+        eFolderERKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0")))
 
         eFolder.Add(eFolderERKP)
         ' Progress is reported only between folders, so the bar jumps in fixed steps: 5, 10, 20,
@@ -464,7 +467,7 @@ Public Class frmKML
     Public Function WebColor(ByVal ColorName As ColorNames) As String
         Select Case ColorName
             Case ColorNames.Black
-                Return "ffffffff"
+                Return "ff000000"
 
             Case ColorNames.Blue
                 Return "ffff0000"
@@ -499,9 +502,10 @@ Public Class frmKML
     End Sub
 
     Private Sub BgwExport_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BgwExport.RunWorkerCompleted
-        ' OK must be set before Close, or FormClosing cancels the close.
-        Me.DialogResult = Windows.Forms.DialogResult.OK
-        MessageBox.Show("File KML exported.")
+        ' OK, or Abort when the export threw, must be set before Close, or FormClosing cancels the
+        ' close.
+        If e.Error Is Nothing Then Me.DialogResult = Windows.Forms.DialogResult.OK Else Me.DialogResult = Windows.Forms.DialogResult.Abort
+        If e.Error Is Nothing Then MessageBox.Show("File KML exported.") Else MessageBox.Show("KML export failed: " & e.Error.Message)
         Me.Close()
     End Sub
 

@@ -167,7 +167,7 @@ Public Class frmMain
                 pbTPset.Visible = True
                 tsItemExports.Enabled = True
                 tsItemExpTxt.Enabled = True
-                tsItemExpDGN.Enabled = True
+                tsItemExpDGN.Enabled = ms8avail
                 Dim bm As New Bitmap(dwgPanel.Width, dwgPanel.Height)
                 'Draw the route
                 If DrawRoute(bm, ViewRange, mpp, ActiveRoute, TPprop, GFKPlist, FwdKPprop, GRKPlist, RevKPprop,
@@ -388,7 +388,7 @@ Public Class frmMain
                 pbTPset.Visible = True
                 tsItemExports.Enabled = True
                 tsItemExpTxt.Enabled = True
-                tsItemExpDGN.Enabled = True
+                tsItemExpDGN.Enabled = ms8avail
                 Dim bm As New Bitmap(dwgPanel.Width, dwgPanel.Height)
                 'Draw the route
                 If DrawRoute(bm, ViewRange, mpp, ActiveRoute, TPprop, GFKPlist, FwdKPprop, GRKPlist, RevKPprop,
@@ -591,8 +591,8 @@ Public Class frmMain
         If openFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Load the configuration files
             If LoadConf(openFileDialog1.FileName, FwdKPprop, RevKPprop, EFKPprop, ERKPprop, TPprop) = True Then
-                ' Check if the Master Geodesy is defined and set the variable "Defined" to false.
-                If IsMastDef = True Then
+                ' Check if the Master Geodesy is defined and its ellipsoidal KPs computed, else set them to false.
+                If IsMastDef = True And IsEFKPAvail = True Then
                     IsEFKPAvail = True
                     IsERKPAvail = True
                     tsItemExpKML.Enabled = True
@@ -892,11 +892,11 @@ Public Class frmMain
             FwdKPprop = rtep.Symbols0
             IsGFKPAvail = True
         End If
-        ' DGN export follows ms8avail in both branches. KML export also needs master geodesy and
-        ' at least one availability flag.
+        ' DGN export follows ms8avail in both branches. KML export also needs master geodesy, the
+        ' ellipsoidal KPs and at least one availability flag.
         If IsGFKPAvail = True Or IsGRKPAvail = True Or IsEFKPAvail = True Or IsERKPAvail = True Or IsRteAvail = True Then
             tsItemExpDGN.Enabled = ms8avail
-            tsItemExpKML.Enabled = IsMastDef
+            tsItemExpKML.Enabled = IsMastDef And IsEFKPAvail
         Else
             tsItemExpDGN.Enabled = ms8avail
             tsItemExpKML.Enabled = False
@@ -926,7 +926,7 @@ Public Class frmMain
         End If
         If IsGFKPAvail = True Or IsGRKPAvail = True Or IsEFKPAvail = True Or IsERKPAvail = True Or IsRteAvail = True Then
             tsItemExpDGN.Enabled = ms8avail
-            tsItemExpKML.Enabled = IsMastDef
+            tsItemExpKML.Enabled = IsMastDef And IsEFKPAvail
         Else
             tsItemExpDGN.Enabled = ms8avail
             tsItemExpKML.Enabled = False
@@ -954,7 +954,7 @@ Public Class frmMain
         End If
         If IsGFKPAvail = True Or IsGRKPAvail = True Or IsEFKPAvail = True Or IsERKPAvail = True Or IsRteAvail = True Then
             tsItemExpDGN.Enabled = ms8avail
-            tsItemExpKML.Enabled = IsMastDef
+            tsItemExpKML.Enabled = IsMastDef And IsEFKPAvail
         Else
             tsItemExpDGN.Enabled = ms8avail
             tsItemExpKML.Enabled = False
@@ -983,7 +983,7 @@ Public Class frmMain
         End If
         If IsGFKPAvail = True Or IsGRKPAvail = True Or IsEFKPAvail = True Or IsERKPAvail = True Or IsRteAvail = True Then
             tsItemExpDGN.Enabled = ms8avail
-            tsItemExpKML.Enabled = IsMastDef
+            tsItemExpKML.Enabled = IsMastDef And IsEFKPAvail
         Else
             tsItemExpDGN.Enabled = ms8avail
             tsItemExpKML.Enabled = False
@@ -1014,7 +1014,7 @@ Public Class frmMain
         End If
         If IsGFKPAvail = True Or IsGRKPAvail = True Or IsEFKPAvail = True Or IsERKPAvail = True Or IsRteAvail = True Then
             tsItemExpDGN.Enabled = ms8avail
-            tsItemExpKML.Enabled = IsMastDef
+            tsItemExpKML.Enabled = IsMastDef And IsEFKPAvail
         Else
             tsItemExpDGN.Enabled = ms8avail
             tsItemExpKML.Enabled = False
@@ -1290,7 +1290,7 @@ Public Class frmMain
                     pbTPset.Visible = True
                     tsItemExports.Enabled = True
                     tsItemExpTxt.Enabled = True
-                    tsItemExpDGN.Enabled = True
+                    tsItemExpDGN.Enabled = ms8avail
                     tsItemExpKML.Enabled = False
                 Else
                     cbGFKPactive.Enabled = False

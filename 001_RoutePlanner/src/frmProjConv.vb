@@ -95,10 +95,11 @@ Public Class frmProjConv
 
     ''' <summary>
     ''' Any close, including the title-bar button, is cancelled until a completed handler sets
-    ''' DialogResult to OK. The dialog therefore cannot be dismissed while a worker runs.
+    ''' DialogResult to OK, or to Abort when a step failed. The dialog therefore cannot be
+    ''' dismissed while a worker runs.
     ''' </summary>
     Private Sub frmProjConv_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
-        If Me.DialogResult = Windows.Forms.DialogResult.OK Then
+        If Me.DialogResult = Windows.Forms.DialogResult.OK Or Me.DialogResult = Windows.Forms.DialogResult.Abort Then
             e.Cancel = False
         Else
             e.Cancel = True
@@ -203,6 +204,8 @@ Public Class frmProjConv
         Dim MyLine As String
         Dim i As Integer
         Dim DskTopFN As String
+        ' A step that threw ends the conversion: the dialog closes with Abort, which callers take as failed.
+        If e.Error IsNot Nothing Then Me.DialogResult = Windows.Forms.DialogResult.Abort : Me.Close() : Return
         If IsDebugVersion Then
             ' write out the route
             DskTopFN = Environment.GetFolderPath(System.Environment.SpecialFolder.Desktop) & "\Rte1.csv"
@@ -254,6 +257,7 @@ Public Class frmProjConv
         Dim MyLine As String
         Dim i As Integer
         Dim DskTopFN As String
+        If e.Error IsNot Nothing Then Me.DialogResult = Windows.Forms.DialogResult.Abort : Me.Close() : Return
         If IsDebugVersion Then
             ' write out the GFKPs
             DskTopFN = Environment.GetFolderPath(System.Environment.SpecialFolder.Desktop) & "\GFKP_1.csv"
@@ -295,6 +299,7 @@ Public Class frmProjConv
         Dim MyLine As String
         Dim i As Integer
         Dim DskTopFN As String
+        If e.Error IsNot Nothing Then Me.DialogResult = Windows.Forms.DialogResult.Abort : Me.Close() : Return
         If IsDebugVersion Then
             ' write out the GRKPs
             DskTopFN = Environment.GetFolderPath(System.Environment.SpecialFolder.Desktop) & "\GRKP_1.csv"
@@ -499,6 +504,7 @@ Public Class frmProjConv
         Dim MyLine As String
         Dim i As Integer
         Dim DskTopFN As String
+        If e.Error IsNot Nothing Then Me.DialogResult = Windows.Forms.DialogResult.Abort : Me.Close() : Return
         If IsDebugVersion Then
             ' write out the GFKPs
             DskTopFN = Environment.GetFolderPath(System.Environment.SpecialFolder.Desktop) & "\GFKP_2.csv"
@@ -687,6 +693,7 @@ Public Class frmProjConv
         Dim MyLine As String
         Dim i As Integer
         Dim DskTopFN As String
+        If e.Error IsNot Nothing Then Me.DialogResult = Windows.Forms.DialogResult.Abort : Me.Close() : Return
         If IsDebugVersion Then
             ' write out the GRKPs
             DskTopFN = Environment.GetFolderPath(System.Environment.SpecialFolder.Desktop) & "\GRKP_2.csv"
@@ -748,6 +755,7 @@ Public Class frmProjConv
         Dim MyLine As String
         Dim i As Integer
         Dim DskTopFN As String
+        If e.Error IsNot Nothing Then Me.DialogResult = Windows.Forms.DialogResult.Abort : Me.Close() : Return
         If IsDebugVersion Then
             ' write out the route
             DskTopFN = Environment.GetFolderPath(System.Environment.SpecialFolder.Desktop) & "\Rte_2.csv"
@@ -866,6 +874,7 @@ Public Class frmProjConv
         Dim MyLine As String
         Dim i As Integer
         Dim DskTopFN As String
+        If e.Error IsNot Nothing Then Me.DialogResult = Windows.Forms.DialogResult.Abort : Me.Close() : Return
         If IsDebugVersion Then
             ' write out the EFKPs
             DskTopFN = Environment.GetFolderPath(System.Environment.SpecialFolder.Desktop) & "\EFKP_1.csv"
@@ -964,6 +973,7 @@ Public Class frmProjConv
         Dim MyLine As String
         Dim i As Integer
         Dim DskTopFN As String
+        If e.Error IsNot Nothing Then Me.DialogResult = Windows.Forms.DialogResult.Abort : Me.Close() : Return
         If IsDebugVersion Then
             ' write out the ERKPs
             DskTopFN = Environment.GetFolderPath(System.Environment.SpecialFolder.Desktop) & "\ERKP_1.csv"

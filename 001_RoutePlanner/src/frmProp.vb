@@ -154,4 +154,8 @@ Public Class frmProp
             DrawSymb(dwgArea, SymbRange, ViewRange, mpp, Symbols0)
         End If
     End Sub
+    'Releases the Graphics of the sample panel
+    Private Sub frmProp_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
+        dwgArea.Dispose()
+    End Sub
 End Class
