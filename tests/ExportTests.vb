@@ -205,7 +205,10 @@ Public Class ExportTests
                        Assert.Equal(staffs(2), staffs(3))
                        ' A turn across east, between legs heading ±0.93 rad, keeps the mark at 0 − π/2.
                        Answering(Sub() Click(frm, "tsItemImport_Click"), FileAnswer(TempFile("500000,4500000|500600,4499200|501200,4500000")))
-                       Assert.Equal(3 * Math.PI / 2, Angle(DgnExported(frm, "CheckBox5"), "TP01"), 6)
+                       Dim turn As String() = DgnExported(frm, "CheckBox5")
+                       Assert.Equal(3 * Math.PI / 2, Angle(turn, "TP01"), 6)
+                       ' The end, on a whole metre, takes the heading of the last leg.
+                       Assert.Equal(2 * Math.PI - Math.Atan2(600, 800), Angle(turn, "TP02"), 6)
                        frm.Close()
                    End Sub)
     End Sub

@@ -296,7 +296,7 @@ Module PreviewFunctions
                 OldKPindex = CInt(Math.Truncate(Route.Segments(Route.SegmentCount - 1).EndPoint.FKP))
                 'calculate angle of Local Tangent
                 AngleRad0 = EMath.CalcHeading(GfKps(OldKPindex - 1), GfKps(OldKPindex)) 'angle incoming
-                AngleRad1 = EMath.CalcHeading(GfKps(OldKPindex), GfKps(OldKPindex + 1)) 'angle outgoing 
+                AngleRad1 = AngleRad0 'the route ends here, so the outgoing leg is the incoming one
                 Tpvertex.MarkHeading = AngleFit2pi(AngleRad0 + (AngleFit2pi(AngleRad1 - AngleRad0 + Math.PI, True) - Math.PI) / 2 - Math.PI / 2, True)
             Else
                 Tpvertex.MarkHeading = 0

@@ -376,7 +376,8 @@ Public Class frmDGN
                 Else
                     gfkp = Math.Truncate(ActiveRoute.Segments(ActiveRoute.SegmentCount - 1).EndPoint.FKP)
                     Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(gfkp - 1), GFKPlist(gfkp))
-                    cpgfkp = jaktools.EMath.CalcHeading(GFKPlist(gfkp), GFKPlist(gfkp + 1))
+                    ' The route ends here, so the outgoing leg is the incoming one.
+                    cpgfkp = Frgfkp
                     TpMarks(ActiveRoute.SegmentCount).MarkHeading = jaktools.EMath.AngleFit2pi((Frgfkp + (jaktools.EMath.AngleFit2pi(cpgfkp - Frgfkp + Math.PI, True) - Math.PI) / 2) - Math.PI / 2, True)
                 End If
                 ' The end mark sits on the end point of the last segment.
