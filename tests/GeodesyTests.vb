@@ -19,9 +19,17 @@ Public Class GeodesyTests
         Dim deg As Func(Of Double, Double) = AddressOf MathFunctions.DegRad
         AssertLL(New Ellipsoid, ProjectionParam.SetUTM(32, True), 650000, 5050000, 10.922938473944, 45.587356559746)
         AssertLL(New Ellipsoid, ProjectionParam.SetUTM(32, False), 650000, 5050000, 10.892924385052, -44.687685438943)
+        ' The default is UTM 31 north.
+        AssertLL(New Ellipsoid, New ProjectionParam, 500000, 0, 3, 0)
+        ' Origins in degrees, with a latitude of 0 or a western longitude, are converted.
+        AssertLL(New Ellipsoid, ProjectionParam.SetTMerc(0, -9, 0.9996, 500000, 0), 500000, 0, -9, 0)
         ' Texas South Central (US survey feet given in metres)
         AssertLL(New Ellipsoid(7008, "Clarke 1866", 6378206.4, 294.9786982),
                  ProjectionParam.SetLambertConical2parallels(deg(27 + 50 / 60), deg(-99), deg(28 + 23 / 60), deg(30 + 17 / 60), 609601.2192, 0),
+                 903277.798, 77650.942, -96.000000012195, 28.499999995412)
+        ' The same in degrees
+        AssertLL(New Ellipsoid(7008, "Clarke 1866", 6378206.4, 294.9786982),
+                 ProjectionParam.SetLambertConical2parallels(27 + 50 / 60, -99, 28 + 23 / 60, 30 + 17 / 60, 609601.2192, 0),
                  903277.798, 77650.942, -96.000000012195, 28.499999995412)
         ' Jamaica National Grid
         AssertLL(New Ellipsoid(7008, "Clarke 1866", 6378206.4, 294.9786982),
@@ -86,6 +94,12 @@ Public Class GeodesyTests
         Assert.Equal(2550138.4553, m.X, 0.0001)
         Assert.Equal(-5749799.8703, m.Y, 0.0001)
         Assert.Equal(1054530.815, m.Z, 0.0001)
+        Assert.Equal(-5.266, mb.RotationXsec, 9)
+        Assert.Equal(-1.238, mb.RotationYsec, 9)
+        Assert.Equal(2.381, mb.RotationZsec, 9)
+        ' Inverting the rotations keeps the rest of the set.
+        Dim inv As ConversionParameters = ConversionParameters.InvertRotations(mb)
+        Assert.Equal(New Object() {mb.Method, mb.DeltaX, mb.ScaleFactorPPM, mb.RotationPointZ, -mb.RotationXrad}, New Object() {inv.Method, inv.DeltaX, inv.ScaleFactorPPM, inv.RotationPointZ, inv.RotationXrad})
         ' The not-defined shift of frmMain is a zero geocentric shift
         Dim nd As ConversionParameters = ConversionParameters.SetConversion(0, 0, 0, "nd")
         Assert.Equal("Geocentric Shift (3 parameters)", nd.Method)

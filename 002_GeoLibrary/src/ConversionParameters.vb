@@ -73,19 +73,19 @@ Public Class ConversionParameters
     ''' <summary>X axis rotation in seconds of arc</summary>
     Public ReadOnly Property RotationXsec() As Double
         Get
-            Return MathFunctions.RadDeg(rX) / 3600
+            Return MathFunctions.RadDeg(rX) * 3600
         End Get
     End Property
     ''' <summary>Y axis rotation in seconds of arc</summary>
     Public ReadOnly Property RotationYsec() As Double
         Get
-            Return MathFunctions.RadDeg(rY) / 3600
+            Return MathFunctions.RadDeg(rY) * 3600
         End Get
     End Property
     ''' <summary>Z axis rotation in seconds of arc</summary>
     Public ReadOnly Property RotationZsec() As Double
         Get
-            Return MathFunctions.RadDeg(rZ) / 3600
+            Return MathFunctions.RadDeg(rZ) * 3600
         End Get
     End Property
     ''' <summary>Scale factor in parts per million</summary>
@@ -187,9 +187,9 @@ Public Class ConversionParameters
     ''' <param name="DeltaX">Delta X (m)</param>
     ''' <param name="DeltaY">Delta Y (m)</param>
     ''' <param name="DeltaZ">Detla Z (m)</param>
-    ''' <param name="RotX">X axis rotation in arcseconds</param>
-    ''' <param name="RotY">Y axis rotation in arcseconds</param>
-    ''' <param name="RotZ">Z axis rotation in arcseconds</param>
+    ''' <param name="RotX">X axis rotation in radians</param>
+    ''' <param name="RotY">Y axis rotation in radians</param>
+    ''' <param name="RotZ">Z axis rotation in radians</param>
     ''' <param name="ScalePPM">Scale factor in parts per million</param>
     ''' <param name="IsPositionVector">Uses position vector convention for rotations if True</param>
     Public Shared Function SetConversion(ByVal DeltaX As Double, ByVal DeltaY As Double, ByVal DeltaZ As Double, ByVal RotX As Double, ByVal RotY As Double, ByVal RotZ As Double, ByVal ScalePPM As Double, ByVal IsPositionVector As Boolean) As ConversionParameters
@@ -229,9 +229,9 @@ Public Class ConversionParameters
     ''' <param name="DeltaX">Delta X (m)</param>
     ''' <param name="DeltaY">Delta Y (m)</param>
     ''' <param name="DeltaZ">Detla Z (m)</param>
-    ''' <param name="RotX">X axis rotation in arcseconds</param>
-    ''' <param name="RotY">Y axis rotation in arcseconds</param>
-    ''' <param name="RotZ">Z axis rotation in arcseconds</param>
+    ''' <param name="RotX">X axis rotation in radians</param>
+    ''' <param name="RotY">Y axis rotation in radians</param>
+    ''' <param name="RotZ">Z axis rotation in radians</param>
     ''' <param name="ScalePPM">Scale factor in parts per million</param>
     ''' <param name="RpointX">Rotation point X coordinate</param>
     ''' <param name="RpointY">Rotation point Y coordinate</param>
@@ -258,10 +258,9 @@ Public Class ConversionParameters
     ''' </summary>
     ''' <param name="Original">Original conversion parameters</param>
     Public Shared Function InvertRotations(ByVal Original As ConversionParameters) As ConversionParameters
-        ' Only the three rotations are carried over, each negated, so rX of 0.5 becomes -0.5.
-        ' Shifts, scale and rotation point stay at the constructor's zeros, and the code stays
-        ' "3p", so Method reports a geocentric translation for the result.
-        Dim tmp As New ConversionParameters
+        ' The set is copied whole and only the three rotations are negated, so rX of 0.5 becomes
+        ' -0.5. Shifts, scale, rotation point and method stay as in the original.
+        Dim tmp As ConversionParameters = DirectCast(Original.MemberwiseClone(), ConversionParameters)
         tmp.rX = -Original.rX
         tmp.rY = -Original.rY
         tmp.rZ = -Original.rZ

@@ -38,8 +38,8 @@ Public Module FormatFunctions
                 End If
                 sout = Format$(CInt(d), "00") & ":" & Format$(CInt(m), "00") & ":" & Format$(CDbl(s), "00.0000")
                 ' CInt rounds degrees and minutes to whole numbers, so only the seconds field
-                ' keeps its fraction.
-                Angle = DegRad(CInt(d) + CInt(m) / 60 + CDbl(s) / (60 ^ 2))
+                ' keeps its fraction. A leading minus sign on the degrees applies to the whole angle.
+                Angle = DegRad(If(Trim(d).StartsWith("-"), -1, 1) * (Math.Abs(CInt(d)) + CInt(m) / 60 + CDbl(s) / (60 ^ 2)))
                 Return sout
             Case DMSformats.DDDMM  'ddd:mm.mmmm
                 pd = InStr(text, ":", CompareMethod.Text)
@@ -51,7 +51,7 @@ Public Module FormatFunctions
                 End If
                 sout = Format$(CInt(d), "00") & ":" & Format$(CDbl(m), "00.0000")
                 ' For example, "45:15.5" gives 45 + 15.5/60 = 45.258333°.
-                Angle = DegRad(CInt(d) + CDbl(m) / 60)
+                Angle = DegRad(If(Trim(d).StartsWith("-"), -1, 1) * (Math.Abs(CInt(d)) + CDbl(m) / 60))
                 Return sout
             Case DMSformats.DDD 'ddd.mmmm
                 d = text
@@ -60,7 +60,7 @@ Public Module FormatFunctions
                 Return sout
             Case DMSformats.DDDMMSS_LONG
                 ' The parts are split on the degree sign and the apostrophe. The trailing double
-                ' quote stays in the seconds text, where it must still convert as a number.
+                ' quote is dropped from the seconds text before it converts as a number.
                 pd = InStr(text, "°", CompareMethod.Text)
                 If pd <> 0 Then
                     d = Left$(text, pd - 1)
@@ -68,7 +68,7 @@ Public Module FormatFunctions
                     pd = InStr(tmpText, "'", CompareMethod.Text)
                     If pd <> 0 Then
                         m = Left$(tmpText, pd - 1)
-                        s = Mid$(tmpText, pd + 1)
+                        s = Replace(Mid$(tmpText, pd + 1), """", "")
                     Else
                         Return ""
                     End If
@@ -76,36 +76,35 @@ Public Module FormatFunctions
                     Return ""
                 End If
                 If CDbl(s) < 10 Then
-                    sout = Format$(CInt(d), "00") & "°" & Format$(CInt(m), "00") & "'0" & Format$(CDbl(s), "00.0000") & """"
+                    sout = Format$(CInt(d), "00") & "°" & Format$(CInt(m), "00") & "'" & Format$(CDbl(s), "00.0000") & """"
                 Else
                     sout = Format$(CInt(d), "00") & "°" & Format$(CInt(m), "00") & "'" & Format$(CDbl(s), "00.0000") & """"
                 End If
-                Angle = DegRad(CInt(d) + CInt(m) / 60 + CDbl(s) / (60 ^ 2))
+                Angle = DegRad(If(Trim(d).StartsWith("-"), -1, 1) * (Math.Abs(CInt(d)) + CInt(m) / 60 + CDbl(s) / (60 ^ 2)))
                 Return sout
             Case DMSformats.DDDMM_LONG
                 pd = InStr(text, "°", CompareMethod.Text)
                 If pd <> 0 Then
                     d = Left$(text, pd - 1)
-                    m = Mid$(text, pd + 1)
+                    m = Replace(Mid$(text, pd + 1), "'", "")
                 Else
                     Return ""
                 End If
                 If CDbl(m) < 10 Then
-                    sout = Format$(d, "00") & "°0" & Format$(CDbl(m), "0.000000") & "'"
+                    sout = Format$(CInt(d), "00") & "°0" & Format$(CDbl(m), "0.000000") & "'"
                 Else
-                    sout = Format$(d, "00") & "°" & Format$(CDbl(m), "0.000000") & "'"
+                    sout = Format$(CInt(d), "00") & "°" & Format$(CDbl(m), "0.000000") & "'"
                 End If
-                Angle = DegRad(CInt(d) + CDbl(m) / 60)
+                Angle = DegRad(If(Trim(d).StartsWith("-"), -1, 1) * (Math.Abs(CInt(d)) + CDbl(m) / 60))
                 Return sout
             Case DMSformats.DDD_UNIT
-                sout = FormatNumber(CDbl(text), 6, True) & "°"
-                Angle = DegRad(CDbl(text))
+                sout = FormatNumber(CDbl(Replace(text, "°", "")), 6, True) & "°"
+                Angle = DegRad(CDbl(Replace(text, "°", "")))
                 Return sout
             Case DMSformats.RAD
-                ' The input is read as degrees. The returned text is the same angle in radians to
-                ' 9 decimals.
-                sout = FormatNumber(DegRad(CDbl(text)), 9, True)
-                Angle = DegRad(CDbl(text))
+                ' The input is read as radians. The returned text is the same angle to 9 decimals.
+                sout = FormatNumber(CDbl(text), 9, True)
+                Angle = CDbl(text)
                 Return sout
             Case Else
                 ' 999 is far outside any radian angle, but callers should test the empty return,
@@ -135,8 +134,8 @@ Public Module FormatFunctions
         Else
             If angleD < 0 Then hem = "W" Else hem = "E"
         End If
-        ' With no suffix, southern and western angles lose their sign entirely, because Abs is
-        ' applied next.
+        ' With no suffix, a southern or western angle is its magnitude behind a minus sign.
+        If Not AddSuffix And angleR < 0 Then Return "-" & FormatDMS(-angleR, DMSfmt, angleDec, IsLat, False)
         If Not AddSuffix Then hem = ""
         angleD = Math.Abs(angleD)
 
@@ -166,7 +165,7 @@ Public Module FormatFunctions
 
                 ' FormatNumber does not pad the integer part, so a leading zero keeps seconds two
                 ' digits wide. For example, 5.25 s becomes "05.25".
-                If s < 10 Then
+                If Math.Round(s, angleDec) < 10 Then
                     Return Format$(d, "00") & ":" & Format$(m, "00") & ":0" & FormatNumber(s, angleDec, True) & hem
                 Else
                     Return Format$(d, "00") & ":" & Format$(m, "00") & ":" & FormatNumber(s, angleDec, True) & hem
@@ -184,7 +183,7 @@ Public Module FormatFunctions
                     d += 1
                 End If
 
-                If m < 10 Then
+                If Math.Round(m, angleDec) < 10 Then
                     Return Format$(d, "00") & ":0" & FormatNumber(m, angleDec, True) & hem
                 Else
                     Return Format$(d, "00") & ":" & FormatNumber(m, angleDec, True) & hem
@@ -209,7 +208,7 @@ Public Module FormatFunctions
                     End If
                 End If
 
-                If s < 10 Then
+                If Math.Round(s, angleDec) < 10 Then
                     Return Format$(d, "00") & "°" & Format$(m, "00") & "'0" & FormatNumber(s, angleDec, True) & """" & hem
                 Else
                     Return Format$(d, "00") & "°" & Format$(m, "00") & "'" & FormatNumber(s, angleDec, True) & """" & hem
@@ -225,7 +224,7 @@ Public Module FormatFunctions
                     d += 1
                 End If
 
-                If m < 10 Then
+                If Math.Round(m, angleDec) < 10 Then
                     Return Format$(d, "00") & "°0" & FormatNumber(m, angleDec, True) & "'" & hem
                 Else
                     Return Format$(d, "00") & "°" & FormatNumber(m, angleDec, True) & "'" & hem
@@ -233,9 +232,9 @@ Public Module FormatFunctions
             Case DMSformats.DDD_UNIT
                 Return FormatNumber(angleD, angleDec, True) & "°" & hem
             Case DMSformats.RAD 'radians
-                ' This uses the signed radian value, so a negative angle carries both a minus sign
-                ' and any hemisphere letter.
-                Return FormatNumber(angleR, angleDec, True) & hem
+                ' The magnitude is shown, as in the other formats, so the hemisphere letter alone
+                ' carries the sign.
+                Return FormatNumber(Math.Abs(angleR), angleDec, True) & hem
             Case Else
                 Return FormatNumber(angleR, angleDec, True) & hem
         End Select
@@ -327,8 +326,9 @@ Public Module FormatFunctions
                 strIN = sr.ReadLine
                 pd = InStr(strIN, ":", CompareMethod.Text)
                 ' The key is the text before the first colon, trimmed and upper-cased, so the
-                ' match ignores case and spacing. Any later colons stay in the value. Each line
-                ' needs a colon, because pd = 0 makes Left get a length of -1.
+                ' match ignores case and spacing. Any later colons stay in the value. A line
+                ' without a colon, a blank one too, aborts the load as an unknown key does.
+                If pd = 0 Then Return False
                 Select Case UCase(Trim(Left(strIN, pd - 1)))
                     Case "ELLIPSOID CODE"
                         ' Values are converted implicitly with the current culture. A number

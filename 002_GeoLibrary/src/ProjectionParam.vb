@@ -88,7 +88,7 @@ Public Class ProjectionParam
         'Origen
         iUTMZone = 31
         iHemisphere = True
-        iLonF = 3
+        iLonF = MathFunctions.DegRad(3)
         iLatF = 0
         iLat1 = 0
         iLat2 = 0
@@ -148,9 +148,9 @@ Public Class ProjectionParam
     End Function
     Public Shared Function SetTMerc(ByVal LatOrigin As Double, ByVal LongOrigin As Double, ByVal OriginScale As Double, ByVal FalseEasting As Double, ByVal FalseNorthing As Double) As GeoLibrary.ProjectionParam
         Dim iProj As New GeoLibrary.ProjectionParam
-        ' Both origin values are kept as radians when either is below pi. Otherwise both are read
-        ' as degrees and converted.
-        If LongOrigin < Math.PI Or LatOrigin < Math.PI Then
+        ' Both origin values are kept as radians when the longitude lies within pi of zero and the
+        ' latitude within pi/2. Otherwise both are read as degrees and converted.
+        If Math.Abs(LongOrigin) <= Math.PI And Math.Abs(LatOrigin) <= Math.PI / 2 Then
             iProj.iMethod = "TMerc"
             'Origen
             iProj.iUTMZone = Int((GeoLibrary.MathFunctions.RadDeg(LongOrigin) + 180) / 6) + 1
@@ -183,8 +183,8 @@ Public Class ProjectionParam
     End Function
     Public Shared Function SetMerc(ByVal LongOrigin As Double, ByVal OriginScale As Double, ByVal FalseEasting As Double, ByVal FalseNorthing As Double) As GeoLibrary.ProjectionParam
         Dim iProj As New GeoLibrary.ProjectionParam
-        ' A longitude below pi is taken as radians, and anything else is read as degrees.
-        If LongOrigin < Math.PI Then
+        ' A longitude within pi of zero is taken as radians, and anything else is read as degrees.
+        If Math.Abs(LongOrigin) <= Math.PI Then
             iProj.iMethod = "Merc"
             'Origen
             iProj.iUTMZone = Int((GeoLibrary.MathFunctions.RadDeg(LongOrigin) + 180) / 6) + 1
@@ -217,7 +217,7 @@ Public Class ProjectionParam
     End Function
     Public Shared Function SetLambertConical1parallel(ByVal LatOrigin As Double, ByVal LongOrigin As Double, ByVal OriginScale As Double, ByVal FalseEasting As Double, ByVal FalseNorthing As Double) As GeoLibrary.ProjectionParam
         Dim iProj As New GeoLibrary.ProjectionParam
-        If LongOrigin < Math.PI Or LatOrigin < Math.PI Then
+        If Math.Abs(LongOrigin) <= Math.PI And Math.Abs(LatOrigin) <= Math.PI / 2 Then
             iProj.iMethod = "LCC1"
             'Origen
             iProj.iUTMZone = Int((GeoLibrary.MathFunctions.RadDeg(LongOrigin) + 180) / 6) + 1
@@ -250,7 +250,7 @@ Public Class ProjectionParam
     End Function
     Public Shared Function SetLambertConical2parallels(ByVal LatOrigin As Double, ByVal LongOrigin As Double, ByVal FirstParallel As Double, ByVal SecondParallel As Double, ByVal FalseEasting As Double, ByVal FalseNorthing As Double) As GeoLibrary.ProjectionParam
         Dim iProj As New GeoLibrary.ProjectionParam
-        If LongOrigin < Math.PI Or LatOrigin < Math.PI Then
+        If Math.Abs(LongOrigin) <= Math.PI And Math.Abs(LatOrigin) <= Math.PI / 2 Then
             iProj.iMethod = "LCC2"
             'Origen
             iProj.iUTMZone = Int((GeoLibrary.MathFunctions.RadDeg(LongOrigin) + 180) / 6) + 1
