@@ -81,14 +81,35 @@ Public Class GeodesyJobTests
     Public Sub ViewShowsWhatIsDefined()
         OnUiThread(Sub()
                        Dim frm As frmMain = Opened()
-                       Dim shown As String = Nothing
+                       Dim shown As String = Nothing, seen As New List(Of String)
                        Dim view As Action = Sub() Answering(Sub() Click(frm, "tsMastView_Click"), OkAnswer(Sub(f) shown = Controls(f).OfType(Of TextBox)().First().Text))
                        view()
                        Assert.Contains("NOT defined", shown)
-                       Answering(Sub() Click(frm, "tsMastDefine_Click"), OkAnswer(), OkAnswer(), OkAnswer())
+                       Dim c As Func(Of Form, String, Control) = Function(f, n) Controls(f).First(Function(x) x.Name = n)
+                       ' Bad input on the way: a custom axis that is no number, then Standard with
+                       ' nothing picked; a method change there and back; a cleared datum shift box.
+                       Answering(Sub() Click(frm, "tsMastDefine_Click"),
+                           OkAnswer(Sub(f)
+                                        CType(c(f, "rbCustom"), RadioButton).Checked = True
+                                        c(f, "tbSMaxis").Text = ""
+                                        seen.AddRange(Answering(Sub() OkAnswer()(f)))
+                                        CType(c(f, "rbStandard"), RadioButton).Checked = True
+                                        CType(c(f, "cbEllipsList"), ComboBox).SelectedIndex = -1
+                                    End Sub),
+                           OkAnswer(Sub(f)
+                                        CType(c(f, "cbProjMethod"), ComboBox).SelectedIndex = 1
+                                        seen.Add(c(f, "tbParam2").Text & " " & c(f, "tbParam3").Text)
+                                        CType(c(f, "cbProjMethod"), ComboBox).SelectedIndex = 2
+                                    End Sub),
+                           OkAnswer(Sub(f)
+                                        c(f, "tbDX").Text = ""
+                                        Invoke(f, "ConvParam_Changed")
+                                        seen.Add(c(f, "tbDX").Text)
+                                    End Sub))
+                       Assert.Equal({"Semi major axis and inverse flattening must be numbers.", "09.000000 0.999600000", "0.0000"}, seen)
                        view()
                        Assert.StartsWith("Geodetic parameters are defined.", shown)
-                       Assert.Contains("Ellipsoid: " & Field(Of Ellipsoid)(frm, "ActiveEllipsoid").Name, shown)
+                       Assert.Contains("Ellipsoid: WGS 84 (7030)", shown)
                        Assert.Contains("Zone: 32 North", shown)
                        frm.Close()
                    End Sub)

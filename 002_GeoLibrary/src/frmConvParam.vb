@@ -176,10 +176,13 @@ Public Class frmConvParam
 
     ''' <summary>
     ''' Runs whenever any parameter box loses focus. Every box is parsed, including disabled ones,
-    ''' so each must hold numeric text. CDbl follows the current culture and throws on empty or
-    ''' non-numeric input.
+    ''' with CDbl in the current culture. If any box holds empty or non-numeric text, the boxes are
+    ''' rewritten from ActiveParam, so the input is rejected and the previous values come back.
     ''' </summary>
     Private Sub ConvParam_Changed() Handles tbDX.LostFocus, tbDY.LostFocus, tbDZ.LostFocus, tbRX.LostFocus, tbRY.LostFocus, tbRZ.LostFocus, tbDS.LostFocus, tbXP.LostFocus, tbYP.LostFocus, tbZP.LostFocus
+        For Each tb As TextBox In {tbDX, tbDY, tbDZ, tbRX, tbRY, tbRZ, tbDS, tbXP, tbYP, tbZP}
+            If Not IsNumeric(tb.Text) Then UpdateParamFields(ActiveParam) : Exit Sub
+        Next
         Dim sc As Double
         Dim dx As Double = CDbl(tbDX.Text)
         Dim dy As Double = CDbl(tbDY.Text)

@@ -25,11 +25,13 @@ Public Class frmEllipsoid
 
     Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
         If IsCustom Then
-            ' CDbl parses with the current culture and throws if either box is not a number.
+            ' CDbl parses with the current culture. If either box is not a number, the dialog says
+            ' so and stays open.
+            If Not IsNumeric(tbSMaxis.Text) Or Not IsNumeric(tbInvFlat.Text) Then MessageBox.Show("Semi major axis and inverse flattening must be numbers.", "Warning!", MessageBoxButtons.OK) : Exit Sub
             ActiveEllips = New Ellipsoid(9999, "Custom Ellipsoid", CDbl(tbSMaxis.Text), CDbl(tbInvFlat.Text))
-        Else
+        ElseIf cbEllipsList.SelectedIndex >= 0 Then
             ' Combo items were added in EllipsList order, so the selected index maps straight into
-            ' the array.
+            ' the array. With no item selected the previous ellipsoid is kept.
             ActiveEllips = EllipsList(cbEllipsList.SelectedIndex)
         End If
         Me.DialogResult = System.Windows.Forms.DialogResult.OK

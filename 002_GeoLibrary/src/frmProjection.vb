@@ -29,14 +29,14 @@ Public Class frmProjection
     Private Sub frmProjection_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' The combo index goes from -1 to a real value inside UpdateParam, which raises
         ' SelectedIndexChanged. So tbParam_LostFocus runs once on load and rebuilds
-        ' ActiveProjParam from the formatted text.
+        ' ActiveProjParam from its own values.
         UpdateParam()
     End Sub
 
     ''' <summary>
-    ''' Also handles the method combo. The six boxes are read by position, so after a method change
-    ''' the previous method's values land in the new method's slots: a TMerc latitude in box 1
-    ''' becomes a Mercator longitude. UpdateParam then rewrites every box from the result.
+    ''' Also handles the method combo. The six boxes are read by position; after a method change the
+    ''' values are taken from ActiveProjParam by meaning instead, since the boxes still hold the
+    ''' previous method's slots. UpdateParam then rewrites every box from the result.
     ''' </summary>
     Private Sub tbParam_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles tbParam1.LostFocus, tbParam2.LostFocus, tbParam3.LostFocus, tbParam4.LostFocus, tbParam5.LostFocus, tbParam6.LostFocus, cbProjMethod.SelectedIndexChanged
         Dim d1, d2, d3, d4, d5, d6 As Double
@@ -79,6 +79,17 @@ Public Class frmProjection
             d6 = 0
         End Try
 
+        If sender Is cbProjMethod Then
+            With ActiveProjParam
+                Select Case cbProjMethod.SelectedIndex
+                    Case 0 : d1 = MathFunctions.RadDeg(.LongOrigin) : d2 = .OriginScale : d3 = .FalseEasting : d4 = .FalseNorthing
+                    Case 2 : d1 = .UTMzone
+                    Case 4 : d1 = MathFunctions.RadDeg(.LatOrigin) : d2 = MathFunctions.RadDeg(.LongOrigin) : d3 = MathFunctions.RadDeg(.FirstParallel) : d4 = MathFunctions.RadDeg(.SecondParallel) : d5 = .FalseEasting : d6 = .FalseNorthing
+                    Case Else : d1 = MathFunctions.RadDeg(.LatOrigin) : d2 = MathFunctions.RadDeg(.LongOrigin) : d3 = .OriginScale : d4 = .FalseEasting : d5 = .FalseNorthing
+                End Select
+            End With
+        End If
+
         Select Case cbProjMethod.SelectedIndex
             Case 0  'Mercator
                 ' Angles are typed in degrees and stored in radians. Scale factor, easting and
@@ -87,12 +98,12 @@ Public Class frmProjection
             Case 1  'Transverse Mercator
                 ActiveProjParam = ProjectionParam.SetTMerc(MathFunctions.DegRad(d1), MathFunctions.DegRad(d2), d3, d4, d5)
             Case 2  'UTM
-                ' A zone of 0, including unparsable text, becomes 1. CInt rounds halves to even,
-                ' so 12.5 gives 12 and 13.5 gives 14.
-                If d1 = 0 Then d1 = 1
-                ' The hemisphere is kept only in the button caption, and a first letter N means
-                ' north.
-                If Strings.Left(btParam7.Text, 1) = "N" Then
+                ' A zone that rounds to 0, including unparsable text, becomes 1. CInt rounds halves
+                ' to even, so 12.5 gives 12 and 13.5 gives 14.
+                If CInt(d1) = 0 Then d1 = 1
+                ' The hemisphere is kept only in the button caption, and any first letter but S
+                ' means north, so an empty caption from another method gives north.
+                If Strings.Left(btParam7.Text, 1) <> "S" Then
                     ActiveProjParam = ProjectionParam.SetUTM(CInt(d1), True)
                 Else
                     ActiveProjParam = ProjectionParam.SetUTM(CInt(d1), False)
@@ -205,7 +216,7 @@ Public Class frmProjection
                 btParam7.Enabled = False
                 cbProjMethod.SelectedIndex = 4
             ' Any other method is shown as UTM zone 1 north. On load, setting the index afterwards
-            ' makes the handler store that setup.
+            ' makes the handler store UTM north in the zone that ActiveProjParam holds.
             Case Else
                 lblParam1.Text = "Zone:" : lblParam2.Text = "" : lblParam3.Text = "" : lblParam4.Text = ""
                 lblParam5.Text = "" : lblParam6.Text = "" : lblParam7.Text = ""
