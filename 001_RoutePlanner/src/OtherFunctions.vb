@@ -166,6 +166,14 @@ Module OtherFunctions
     End Sub
 
     ''' <summary>
+    ''' Mean of an incoming and an outgoing heading, half way along the turn from one to the other,
+    ''' so 7π/4 and π/4 give 0 rather than π.
+    ''' </summary>
+    Public Function MeanHeading(ByVal Incoming As Double, ByVal Outgoing As Double) As Double
+        Return Incoming + (EMath.AngleFit2pi(Outgoing - Incoming + Math.PI, True) - Math.PI) / 2
+    End Function
+
+    ''' <summary>
     ''' Text angle of a KP label, counter-clockwise from east: level across a flag at π/2 with no
     ''' rotation, as DrawKPflags turns it.
     ''' </summary>

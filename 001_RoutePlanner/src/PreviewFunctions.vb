@@ -64,7 +64,7 @@ Module PreviewFunctions
                     ' The mark faces along the mean of the incoming and outgoing headings, turned
                     ' back by π/2. Example: incoming 0 and outgoing π/2 give π/4 − π/2, fitted to
                     ' 7π/4. The mean lies half way along the turn, so 7π/4 and π/4 give 0.
-                    Tpvertex.MarkHeading = AngleFit2pi(AngleRad0 + (AngleFit2pi(AngleRad1 - AngleRad0 + Math.PI, True) - Math.PI) / 2 - Math.PI / 2, True)
+                    Tpvertex.MarkHeading = AngleFit2pi(MeanHeading(AngleRad0, AngleRad1) - Math.PI / 2, True)
                 Else
                     Tpvertex.MarkHeading = 0
                 End If
@@ -297,7 +297,7 @@ Module PreviewFunctions
                 'calculate angle of Local Tangent
                 AngleRad0 = EMath.CalcHeading(GfKps(OldKPindex - 1), GfKps(OldKPindex)) 'angle incoming
                 AngleRad1 = AngleRad0 'the route ends here, so the outgoing leg is the incoming one
-                Tpvertex.MarkHeading = AngleFit2pi(AngleRad0 + (AngleFit2pi(AngleRad1 - AngleRad0 + Math.PI, True) - Math.PI) / 2 - Math.PI / 2, True)
+                Tpvertex.MarkHeading = AngleFit2pi(MeanHeading(AngleRad0, AngleRad1) - Math.PI / 2, True)
             Else
                 Tpvertex.MarkHeading = 0
             End If

@@ -212,7 +212,7 @@ Public Class frmDGN
                     End If
                     ' The flag stands perpendicular to the route, at heading + Pi/2. Side turns it
                     ' by Pi to the other side of the line.
-                    GFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi((Frgfkp + (jaktools.EMath.AngleFit2pi(cpgfkp - Frgfkp + Math.PI, True) - Math.PI) / 2) + Math.PI / 2, True)
+                    GFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(MeanHeading(Frgfkp, cpgfkp) + Math.PI / 2, True)
                     If GFKPprop.Side Then
                         GFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(GFflags(indGFKP).FlagHeading - Math.PI, True)
                     End If
@@ -253,7 +253,7 @@ Public Class frmDGN
                         cpgfkp = jaktools.EMath.CalcHeading(GRKPlist(counter), GRKPlist(counter + 1))
                     End If
 
-                    GRflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi((Frgfkp + (jaktools.EMath.AngleFit2pi(cpgfkp - Frgfkp + Math.PI, True) - Math.PI) / 2) + Math.PI / 2, True)
+                    GRflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(MeanHeading(Frgfkp, cpgfkp) + Math.PI / 2, True)
                     If GRKPprop.Side Then
                         GRflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(GRflags(indGFKP).FlagHeading - Math.PI, True)
                     End If
@@ -284,7 +284,7 @@ Public Class frmDGN
                         Frgfkp = jaktools.EMath.CalcHeading(EFKPlist(counter), EFKPlist(counter + 1))
                         cpgfkp = jaktools.EMath.CalcHeading(EFKPlist(counter), EFKPlist(counter + 1))
                     End If
-                    EFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi((Frgfkp + (jaktools.EMath.AngleFit2pi(cpgfkp - Frgfkp + Math.PI, True) - Math.PI) / 2) + Math.PI / 2, True)
+                    EFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(MeanHeading(Frgfkp, cpgfkp) + Math.PI / 2, True)
                     If EFKPprop.Side Then
                         EFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(EFflags(indGFKP).FlagHeading - Math.PI, True)
                     End If
@@ -316,7 +316,7 @@ Public Class frmDGN
                         Frgfkp = jaktools.EMath.CalcHeading(ERKPlist(counter), ERKPlist(counter + 1))
                         cpgfkp = jaktools.EMath.CalcHeading(ERKPlist(counter), ERKPlist(counter + 1))
                     End If
-                    ERflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi((Frgfkp + (jaktools.EMath.AngleFit2pi(cpgfkp - Frgfkp + Math.PI, True) - Math.PI) / 2) + Math.PI / 2, True)
+                    ERflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(MeanHeading(Frgfkp, cpgfkp) + Math.PI / 2, True)
                     If ERKPprop.Side Then
                         ERflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(ERflags(indGFKP).FlagHeading - Math.PI, True)
                     End If
@@ -349,7 +349,7 @@ Public Class frmDGN
                         gfkp = Math.Truncate(ActiveRoute.Segments(indTP).StartPoint.FKP)
                         Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(Math.Max(gfkp - 1, 0)), GFKPlist(Math.Max(gfkp, 1)))
                         cpgfkp = jaktools.EMath.CalcHeading(GFKPlist(gfkp), GFKPlist(gfkp + 1))
-                        TpMarks(indTP).MarkHeading = jaktools.EMath.AngleFit2pi((Frgfkp + (jaktools.EMath.AngleFit2pi(cpgfkp - Frgfkp + Math.PI, True) - Math.PI) / 2) - Math.PI / 2, True)
+                        TpMarks(indTP).MarkHeading = jaktools.EMath.AngleFit2pi(MeanHeading(Frgfkp, cpgfkp) - Math.PI / 2, True)
                     End If
                     TpMarks(indTP).BasePoint = ActiveRoute.Segments(indTP).StartPoint
                     PopulateMark(TPprop, TpMarks(indTP))
@@ -378,7 +378,7 @@ Public Class frmDGN
                     Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(gfkp - 1), GFKPlist(gfkp))
                     ' The route ends here, so the outgoing leg is the incoming one.
                     cpgfkp = Frgfkp
-                    TpMarks(ActiveRoute.SegmentCount).MarkHeading = jaktools.EMath.AngleFit2pi((Frgfkp + (jaktools.EMath.AngleFit2pi(cpgfkp - Frgfkp + Math.PI, True) - Math.PI) / 2) - Math.PI / 2, True)
+                    TpMarks(ActiveRoute.SegmentCount).MarkHeading = jaktools.EMath.AngleFit2pi(MeanHeading(Frgfkp, cpgfkp) - Math.PI / 2, True)
                 End If
                 ' The end mark sits on the end point of the last segment.
                 TpMarks(ActiveRoute.SegmentCount).BasePoint = ActiveRoute.Segments(ActiveRoute.SegmentCount - 1).EndPoint
@@ -413,7 +413,7 @@ Public Class frmDGN
                             gfkp = Math.Truncate(ActiveRoute.Segments(indTP).StartPoint.FKP)
                             Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(Math.Max(gfkp - 1, 0)), GFKPlist(Math.Max(gfkp, 1)))
                             cpgfkp = jaktools.EMath.CalcHeading(GFKPlist(gfkp), GFKPlist(gfkp + 1))
-                            TpMarks(IndCP).MarkHeading = jaktools.EMath.AngleFit2pi((Frgfkp + (jaktools.EMath.AngleFit2pi(cpgfkp - Frgfkp + Math.PI, True) - Math.PI) / 2) - Math.PI / 2, True)
+                            TpMarks(IndCP).MarkHeading = jaktools.EMath.AngleFit2pi(MeanHeading(Frgfkp, cpgfkp) - Math.PI / 2, True)
                         End If
                         TpMarks(IndCP + 1).MarkHeading = TpMarks(IndCP).MarkHeading
 
@@ -764,7 +764,12 @@ Public Class frmDGN
         Me.Height = 380
         btSelDGN.Enabled = True
         btWriteDGN.Enabled = False
-        If e.Error Is Nothing Then MessageBox.Show("Export Completed") Else MessageBox.Show("Export failed: " & e.Error.Message)
-        If e.Error Is Nothing Then lblProgress.Text = "Export Completed" Else lblProgress.Text = "Export failed"
+        If e.Error Is Nothing Then
+            MessageBox.Show("Export Completed")
+            lblProgress.Text = "Export Completed"
+        Else
+            MessageBox.Show("Export failed: " & e.Error.Message)
+            lblProgress.Text = "Export failed"
+        End If
     End Sub
 End Class

@@ -504,8 +504,13 @@ Public Class frmKML
     Private Sub BgwExport_RunWorkerCompleted(sender As Object, e As System.ComponentModel.RunWorkerCompletedEventArgs) Handles BgwExport.RunWorkerCompleted
         ' OK, or Abort when the export threw, must be set before Close, or FormClosing cancels the
         ' close.
-        If e.Error Is Nothing Then Me.DialogResult = Windows.Forms.DialogResult.OK Else Me.DialogResult = Windows.Forms.DialogResult.Abort
-        If e.Error Is Nothing Then MessageBox.Show("File KML exported.") Else MessageBox.Show("KML export failed: " & e.Error.Message)
+        If e.Error Is Nothing Then
+            Me.DialogResult = Windows.Forms.DialogResult.OK
+            MessageBox.Show("File KML exported.")
+        Else
+            Me.DialogResult = Windows.Forms.DialogResult.Abort
+            MessageBox.Show("KML export failed: " & e.Error.Message)
+        End If
         Me.Close()
     End Sub
 

@@ -138,22 +138,11 @@ Public Class frmMain
                 ' As Import does, the ellipsoidal KPs of the new route come from frmProjConv.
                 If IsMastDef = True Then
                     IsEFKPAvail = False
-                    IsERKPAvail = False
                     If IsGFKPAvail = True Then
-                        Dim ConvProj As New frmProjConv(ActiveRoute, ActiveProjParams, ActiveEllipsoid,
-                                         GFKPlist, GRKPlist, EFKPlist, ERKPlist)
-                        If ConvProj.ShowDialog = System.Windows.Forms.DialogResult.OK Then
-                            ActiveRoute = ConvProj.ActiveRoute
-                            GFKPlist = ConvProj.GridForwardKps
-                            GRKPlist = ConvProj.GridReverseKps
-                            EFKPlist = ConvProj.EllipsoidicForwardKps
-                            ERKPlist = ConvProj.EllipsoidicReverseKps
-                            IsEFKPAvail = True
-                            IsERKPAvail = True
-                        Else
-                            MessageBox.Show("Error in evaluate the route.", "Warning!", MessageBoxButtons.OK)
-                        End If
+                        IsEFKPAvail = ComputeGeoKPs(ActiveRoute, ActiveProjParams, ActiveEllipsoid, GFKPlist, GRKPlist, EFKPlist, ERKPlist)
+                        If IsEFKPAvail = False Then MessageBox.Show("Error in evaluate the route.", "Warning!", MessageBoxButtons.OK)
                     End If
+                    IsERKPAvail = IsEFKPAvail
                 End If
                 ' Set the centre of the view and the Metre Per Pixel (mpp)
                 SetCenter(ViewRange, dwgPanel.Width, dwgPanel.Height, centralcoord, RouteRange)
@@ -591,7 +580,8 @@ Public Class frmMain
         If openFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK Then
             ' Load the configuration files
             If LoadConf(openFileDialog1.FileName, FwdKPprop, RevKPprop, EFKPprop, ERKPprop, TPprop) = True Then
-                ' Check if the Master Geodesy is defined and its ellipsoidal KPs computed, else set them to false.
+                ' Check if the Master Geodesy is defined and its ellipsoidal KPs computed, else set
+                ' them to false.
                 If IsMastDef = True And IsEFKPAvail = True Then
                     IsEFKPAvail = True
                     IsERKPAvail = True
