@@ -145,9 +145,9 @@ Public Class ConversionParameters
         ' A default instance reports Geocentric Translation, with every shift, rotation, scale and
         ' rotation point value at zero.
         ConvMethod = "3p"
-        dX = Me.DeltaX
-        dY = Me.DeltaY
-        dZ = Me.DeltaZ
+        dX = 0
+        dY = 0
+        dZ = 0
         rX = 0
         rY = 0
         rZ = 0

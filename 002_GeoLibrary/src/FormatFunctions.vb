@@ -176,8 +176,8 @@ Public Module FormatFunctions
 
                 ' Same carry for minutes. For example, 0.99999999° is 59.9999994 min, which rounds
                 ' to 60 at 4 decimals, so the output is 01:00.0000.
-                Dim ss As Double = Math.Round(m, angleDec)
-                If ss = 60 Then
+                Dim mm As Double = Math.Round(m, angleDec)
+                If mm = 60 Then
                     '    automatic change when rounding angline (e.g. add 1 to degrees; correct minutes)
                     m = 0
                     d += 1
@@ -217,8 +217,8 @@ Public Module FormatFunctions
                 d = Math.Truncate(angleD)
                 m = (angleD - d) * 60
 
-                Dim ss As Double = Math.Round(m, angleDec)
-                If ss = 60 Then
+                Dim mm As Double = Math.Round(m, angleDec)
+                If mm = 60 Then
                     '    automatic change when rounding angline (e.g. add 1 to degrees; correct minutes)
                     m = 0
                     d += 1
@@ -311,7 +311,7 @@ Public Module FormatFunctions
         Dim ellUnit As String = "metre"
         ' These defaults describe UTM zone 31 north on the WGS 84 ellipsoid. They take effect only
         ' for keys absent from the file.
-        Dim projMethod As String = "UTM", projKey As String, projUTMzone As Integer = 31, projNH As Boolean = True
+        Dim projMethod As String = "UTM", projUTMzone As Integer = 31, projNH As Boolean = True
         Dim projLatOri As Double, projLonOri As Double, projFP As Double, projSP As Double
         Dim projSc As Double, projE0 As Double, projN0 As Double
         Dim projParam As ProjectionParam
@@ -400,10 +400,9 @@ Public Module FormatFunctions
         Ellipsoid = New Ellipsoid(ellCode, ellName, ellSemiAxis, ellInvFlat)
 
         'set Projection
-        projKey = projMethod
         ' Unlike the keys, method names are matched exactly, with case. An unrecognised name falls
         ' back to UTM zone 32 north, not to the zone 31 default declared above.
-        Select Case projKey
+        Select Case projMethod
             Case "UTM"
                 projParam = ProjectionParam.SetUTM(projUTMzone, projNH)
             Case "TMerc"

@@ -15,14 +15,14 @@ Namespace Global.jaktools
         Public Function SaveDatumX(ByVal FileName As String, ByVal Ellipsoid As Ellipsoid _
                                  , ByVal Projection As ProjectionParam _
                                  , ByVal ConversionParam As ConversionParameters) As Boolean
-            Dim text As String = IO.Path.GetTempFileName()
-            SaveDatum(text, Ellipsoid, Projection, ConversionParam)
+            Dim tempFile As String = IO.Path.GetTempFileName()
+            SaveDatum(tempFile, Ellipsoid, Projection, ConversionParam)
             Dim crs As New XElement("CRS")
-            For Each line As String In IO.File.ReadAllLines(text)
+            For Each line As String In IO.File.ReadAllLines(tempFile)
                 Dim pd As Integer = line.IndexOf(":"c)
                 crs.Add(New XElement("Item", New XAttribute("Key", line.Substring(0, pd)), line.Substring(pd + 1).Trim()))
             Next
-            IO.File.Delete(text)
+            IO.File.Delete(tempFile)
             crs.Save(FileName)
             Return True
         End Function
@@ -38,14 +38,14 @@ Namespace Global.jaktools
         Public Function LoadDatumX(ByVal FileName As String, ByRef Ellipsoid As Ellipsoid _
                                  , ByRef Projection As ProjectionParam _
                                  , ByRef ConversionParam As ConversionParameters) As Boolean
-            Dim text As String = IO.Path.GetTempFileName()
+            Dim tempFile As String = IO.Path.GetTempFileName()
             Try
-                IO.File.WriteAllLines(text, XElement.Load(FileName).Elements("Item").Select(Function(x) x.@Key & ": " & x.Value))
-                Return LoadDatum(text, Ellipsoid, Projection, ConversionParam)
+                IO.File.WriteAllLines(tempFile, XElement.Load(FileName).Elements("Item").Select(Function(x) x.@Key & ": " & x.Value))
+                Return LoadDatum(tempFile, Ellipsoid, Projection, ConversionParam)
             Catch ex As Exception
                 Return False
             Finally
-                IO.File.Delete(text)
+                IO.File.Delete(tempFile)
             End Try
         End Function
     End Module

@@ -38,10 +38,10 @@ Namespace Global.jaktools
                                           4397 / 161280 * n ^ 4}
                     ' Meridian distance of the latitude of origin
                     Dim Q0 As Double = Asinh(Math.Tan(Prj.LatOrigin)) - e * Atanh(e * Math.Sin(Prj.LatOrigin))
-                    Dim xiO As Double = Math.Atan(Math.Sinh(Q0))
-                    Dim xi0 As Double = xiO
+                    Dim beta0 As Double = Math.Atan(Math.Sinh(Q0))
+                    Dim xi0 As Double = beta0
                     For k As Integer = 1 To 4
-                        xi0 += h(k - 1) * Math.Sin(2 * k * xiO)
+                        xi0 += h(k - 1) * Math.Sin(2 * k * beta0)
                     Next
                     Dim M0 As Double = B * xi0
 

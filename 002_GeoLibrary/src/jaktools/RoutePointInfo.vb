@@ -1,13 +1,10 @@
-Imports midPoint = RoutePlanner.wayPoint.midPoint
-Imports ExtMath = ExtendedMath.Math
-
 Namespace Global.jaktools
 ''' <summary>
 ''' Struktura zawierajaca dane fizyczne punktu trasy
 ''' </summary>
 Public Structure RoutePointInfo
     ''' <summary>
-    ''' Dim in a Structure means Public, and assigning a PointInfo copies all nine fields, so
+    ''' Dim in a Structure means Public, and assigning a RoutePointInfo copies all nine fields, so
     ''' changing a copy leaves the original unchanged.
     ''' </summary>
     Dim X As Double 'współrzędna pozioma
