@@ -19,17 +19,17 @@ Module PreviewFunctions
         ' ticked. BmpRange is the world extent of the bitmap and BmpMpP is world units per pixel.
         ' Always returns True.
         Dim MyDwg As Graphics = Graphics.FromImage(DrawingSurface) 'get graphic object parent
-        Dim FlagInfo As RoutePointInfo, ThisCP As PointF
-        Dim TpLabel As String, IpLabel As String
+        Dim ArcCenter As RoutePointInfo, ThisCP As PointF
+        Dim CpLabel As String, IpLabel As String
         Dim CrsAngle As Double, IntAngle As Double
-        Dim TheCrc As String
+        Dim TpText As String
         Dim theLine As New Pen(Brushes.Black)
         Dim TLoc As Point, StartPoint As Point, EndPoint As Point
-        Dim ChordLength As Double, CurveRadiousMpp As Double, RadChordHead As Double, SegmAngle As Double
+        Dim ChordLength As Double, CurveRadius As Double, RadChordHead As Double, SegmAngle As Double
         Dim TextOffset As Single
         Dim tVfont As Font, tVfont2 As Font
         Dim AngleRad0 As Double, AngleRad1 As Double
-        Dim KPindex As Integer
+        Dim SegIndex As Integer
         Dim VrepBrush As New SolidBrush(KPcolor(TpSetting.TPColor))
         Dim OldKPindex As Integer = 0
         Dim adfAngleRad0 As Double, adfAngleRad1 As Double
@@ -44,11 +44,11 @@ Module PreviewFunctions
         Dim cd As Integer = TpSetting.InfoEdec
         Dim cs As DmsSign = TpSetting.InfoEsign
 
-        TheCrc = ""
+        TpText = ""
         MyDwg.Clear(Color.White) 'clear canvas with background color
         For Ic = 0 To Route.SegmentCount - 1 'starts to draw
-            TheCrc = "TP" & Format(Ic, "00")
-            TpLabel = "CP" & Format(Ic, "00") 'prepare label
+            TpText = "TP" & Format(Ic, "00")
+            CpLabel = "CP" & Format(Ic, "00") 'prepare label
             IpLabel = "IP" & Format(Ic, "00")
             If frmMain.cbTPactive.Checked Then
                 tVfont = New Font(TpSetting.FontName, CSng(TpSetting.FontSize / BmpMpP))
@@ -90,19 +90,19 @@ Module PreviewFunctions
                 If TpSetting.IsInfoEnable Then 'write in route
                     If IsMastDatumAvail Then
                         With Route.Segments(Ic)
-                            TheCrc = TheCrc & vbCrLf & FormatNumber(.StartPoint.X, 2, TriState.True, TriState.False, TriState.False) & "mE "
-                            TheCrc = TheCrc & FormatNumber(.StartPoint.Y, 2, TriState.True, TriState.False, TriState.False) & "mN"
-                            TheCrc = TheCrc & vbCrLf & FormatDMS(.StartPoint.Lon, cf, cs, cd, False)
-                            TheCrc = TheCrc & " " & FormatDMS(.StartPoint.Lat, cf, cs, cd, True)
-                            TheCrc = TheCrc & vbCrLf & "FKP:" & FormatNumber(.StartPoint.FKP / 1000, 3, TriState.True, TriState.False, TriState.False)
-                            TheCrc = TheCrc & "  RKP:" & FormatNumber(.StartPoint.RKP / 1000, 3, TriState.True, TriState.False, TriState.False)
-                            TheCrc = TheCrc & vbCrLf & "EFKP:" & FormatNumber(.StartPoint.EllFKP / 1000, 3, TriState.True, TriState.False, TriState.False)
-                            TheCrc = TheCrc & "  ERKP:" & FormatNumber(.StartPoint.EllRKP / 1000, 3, TriState.True, TriState.False, TriState.False)
+                            TpText = TpText & vbCrLf & FormatNumber(.StartPoint.X, 2, TriState.True, TriState.False, TriState.False) & "mE "
+                            TpText = TpText & FormatNumber(.StartPoint.Y, 2, TriState.True, TriState.False, TriState.False) & "mN"
+                            TpText = TpText & vbCrLf & FormatDMS(.StartPoint.Lon, cf, cs, cd, False)
+                            TpText = TpText & " " & FormatDMS(.StartPoint.Lat, cf, cs, cd, True)
+                            TpText = TpText & vbCrLf & "FKP:" & FormatNumber(.StartPoint.FKP / 1000, 3, TriState.True, TriState.False, TriState.False)
+                            TpText = TpText & "  RKP:" & FormatNumber(.StartPoint.RKP / 1000, 3, TriState.True, TriState.False, TriState.False)
+                            TpText = TpText & vbCrLf & "EFKP:" & FormatNumber(.StartPoint.EllFKP / 1000, 3, TriState.True, TriState.False, TriState.False)
+                            TpText = TpText & "  ERKP:" & FormatNumber(.StartPoint.EllRKP / 1000, 3, TriState.True, TriState.False, TriState.False)
 
-                            TpLabel = TpLabel & vbCrLf & FormatNumber(.CenterPoint.X, 2, TriState.True, TriState.False, TriState.False) & "mE "
-                            TpLabel = TpLabel & FormatNumber(.CenterPoint.Y, 2, TriState.True, TriState.False, TriState.False) & "mN"
-                            TpLabel = TpLabel & vbCrLf & FormatDMS(.CenterPoint.Lon, cf, cs, cd, False)
-                            TpLabel = TpLabel & " " & FormatDMS(.CenterPoint.Lat, cf, cs, cd, True)
+                            CpLabel = CpLabel & vbCrLf & FormatNumber(.CenterPoint.X, 2, TriState.True, TriState.False, TriState.False) & "mE "
+                            CpLabel = CpLabel & FormatNumber(.CenterPoint.Y, 2, TriState.True, TriState.False, TriState.False) & "mN"
+                            CpLabel = CpLabel & vbCrLf & FormatDMS(.CenterPoint.Lon, cf, cs, cd, False)
+                            CpLabel = CpLabel & " " & FormatDMS(.CenterPoint.Lat, cf, cs, cd, True)
 
                             IpLabel = IpLabel & vbCrLf & FormatNumber(.Ipoint.X, 2, TriState.True, TriState.False, TriState.False) & "mE "
                             IpLabel = IpLabel & FormatNumber(.Ipoint.Y, 2, TriState.True, TriState.False, TriState.False) & "mN"
@@ -111,13 +111,13 @@ Module PreviewFunctions
                         End With
                     Else
                         With Route.Segments(Ic)
-                            TheCrc = TheCrc & vbCrLf & FormatNumber(.StartPoint.X, 2, TriState.True, TriState.False, TriState.False) & "mE "
-                            TheCrc = TheCrc & FormatNumber(.StartPoint.Y, 2, TriState.True, TriState.False, TriState.False) & "mN"
-                            TheCrc = TheCrc & vbCrLf & "FKP:" & FormatNumber(.StartPoint.FKP / 1000, 3, TriState.True, TriState.False, TriState.False)
-                            TheCrc = TheCrc & "  RKP:" & FormatNumber(.StartPoint.RKP / 1000, 3, TriState.True, TriState.False, TriState.False)
+                            TpText = TpText & vbCrLf & FormatNumber(.StartPoint.X, 2, TriState.True, TriState.False, TriState.False) & "mE "
+                            TpText = TpText & FormatNumber(.StartPoint.Y, 2, TriState.True, TriState.False, TriState.False) & "mN"
+                            TpText = TpText & vbCrLf & "FKP:" & FormatNumber(.StartPoint.FKP / 1000, 3, TriState.True, TriState.False, TriState.False)
+                            TpText = TpText & "  RKP:" & FormatNumber(.StartPoint.RKP / 1000, 3, TriState.True, TriState.False, TriState.False)
 
-                            TpLabel = TpLabel & vbCrLf & FormatNumber(.CenterPoint.X, 2, TriState.True, TriState.False, TriState.False) & "mE "
-                            TpLabel = TpLabel & FormatNumber(.CenterPoint.Y, 2, TriState.True, TriState.False, TriState.False) & "mN"
+                            CpLabel = CpLabel & vbCrLf & FormatNumber(.CenterPoint.X, 2, TriState.True, TriState.False, TriState.False) & "mE "
+                            CpLabel = CpLabel & FormatNumber(.CenterPoint.Y, 2, TriState.True, TriState.False, TriState.False) & "mN"
 
                             IpLabel = IpLabel & vbCrLf & FormatNumber(.Ipoint.X, 2, TriState.True, TriState.False, TriState.False) & "mE "
                             IpLabel = IpLabel & FormatNumber(.Ipoint.Y, 2, TriState.True, TriState.False, TriState.False) & "mN"
@@ -139,14 +139,14 @@ Module PreviewFunctions
                 End If
                 ' Labels are skipped once the scaled font size is 1 or less, so a zoomed-out view
                 ' draws no unreadable text.
-                If tVfont.Size > 1 Then MyDwg.DrawString(TheCrc, tVfont, VrepBrush, 0, TextOffset)
+                If tVfont.Size > 1 Then MyDwg.DrawString(TpText, tVfont, VrepBrush, 0, TextOffset)
                 'need to draw center point
                 MyDwg.ResetTransform()
                 If TpSetting.IsCenterEnable Then
                     ' Only curves have a centre and an intersection point. Straight segments get
                     ' just their start mark.
                     If Not Route.Segments(Ic).IsLine Then
-                        CurveRadiousMpp = Route.Segments(Ic).Radious
+                        CurveRadius = Route.Segments(Ic).Radious
                         Curve1.X = Route.Segments(Ic).StartPoint.X
                         Curve1.Y = Route.Segments(Ic).StartPoint.Y
                         Curve2.X = Route.Segments(Ic).EndPoint.X
@@ -155,7 +155,7 @@ Module PreviewFunctions
                         ' Central angle of the arc from chord c and radius R is θ = 2·asin(c /
                         ' 2R). Example: R = 100 and c = 100 give 2·asin(0.5) = π/3 (60°). A chord
                         ' longer than 2R makes Asin return NaN.
-                        SegmAngle = CSng(2 * Math.Asin(ChordLength / 2 / CurveRadiousMpp))
+                        SegmAngle = CSng(2 * Math.Asin(ChordLength / 2 / CurveRadius))
                         RadChordHead = CSng(EMath.CalcHeading(Curve1, Curve2))
                         If Route.Segments(Ic).IsBendLeft Then
                             ' (2π − θ)/2 − π/2 reduces to π/2 − θ/2, the base angle of the
@@ -196,7 +196,7 @@ Module PreviewFunctions
                         Else
                             TextOffset = -CSng(TpSetting.FontSize / 2 / BmpMpP)
                         End If
-                        If tVfont.Size > 1 Then MyDwg.DrawString(TpLabel, tVfont, VrepBrush, 0, TextOffset)
+                        If tVfont.Size > 1 Then MyDwg.DrawString(CpLabel, tVfont, VrepBrush, 0, TextOffset)
                         MyDwg.ResetTransform()
                         'draw Ipoint
                         Tpvertex.BasePoint = Route.Segments(Ic).Ipoint
@@ -229,15 +229,15 @@ Module PreviewFunctions
                 TLoc.X = CInt((Route.Segments(Ic).StartPoint.X - BmpRange.Xmin) / BmpMpP)
                 TLoc.Y = CInt((-(Route.Segments(Ic).StartPoint.Y - BmpRange.Ymax)) / BmpMpP)
                 MyDwg.FillEllipse(Brushes.Black, TLoc.X - 3, TLoc.Y - 3, 7, 7)
-                MyDwg.DrawString(TheCrc, tVfont2, Brushes.Black, TLoc.X + 2, TLoc.Y)
+                MyDwg.DrawString(TpText, tVfont2, Brushes.Black, TLoc.X + 2, TLoc.Y)
                 If Not Route.Segments(Ic).IsLine Then
-                    CurveRadiousMpp = Route.Segments(Ic).Radious
+                    CurveRadius = Route.Segments(Ic).Radious
                     Curve1.X = Route.Segments(Ic).StartPoint.X
                     Curve1.Y = Route.Segments(Ic).StartPoint.Y
                     Curve2.X = Route.Segments(Ic).EndPoint.X
                     Curve2.Y = Route.Segments(Ic).EndPoint.Y
                     ChordLength = Math.Sqrt((Curve1.X - Curve2.X) ^ 2 + (Curve1.Y - Curve2.Y) ^ 2)
-                    SegmAngle = CSng(2 * Math.Asin(ChordLength / 2 / CurveRadiousMpp))
+                    SegmAngle = CSng(2 * Math.Asin(ChordLength / 2 / CurveRadius))
                     RadChordHead = CSng(EMath.CalcHeading(Curve1, Curve2))
                     If Route.Segments(Ic).IsBendLeft Then
                         IntAngle = AngleFit2pi(RadChordHead + (2 * Math.PI - SegmAngle) / 2 - (Math.PI / 2), True)
@@ -246,11 +246,11 @@ Module PreviewFunctions
                         IntAngle = AngleFit2pi(RadChordHead - (2 * Math.PI - SegmAngle) / 2 + (Math.PI / 2), True)
                         adfAngleRad1 = AngleFit2pi(Math.PI - IntAngle, True)
                     End If
-                    FlagInfo = Route.Segments(Ic).CenterPoint
-                    ThisCP.X = CInt((FlagInfo.X - BmpRange.Xmin) / BmpMpP)
-                    ThisCP.Y = CInt((-(FlagInfo.Y - BmpRange.Ymax)) / BmpMpP)
+                    ArcCenter = Route.Segments(Ic).CenterPoint
+                    ThisCP.X = CInt((ArcCenter.X - BmpRange.Xmin) / BmpMpP)
+                    ThisCP.Y = CInt((-(ArcCenter.Y - BmpRange.Ymax)) / BmpMpP)
                     MyDwg.FillEllipse(Brushes.Red, ThisCP.X - 3, ThisCP.Y - 3, 7, 7)
-                    MyDwg.DrawString(TpLabel, tVfont2, Brushes.Red, ThisCP)
+                    MyDwg.DrawString(CpLabel, tVfont2, Brushes.Red, ThisCP)
 
                     xmid = Route.Segments(Ic).Ipoint.X
                     ymid = Route.Segments(Ic).Ipoint.Y
@@ -268,25 +268,25 @@ Module PreviewFunctions
             ' N segments have N + 1 turning points. The last one is the end of the last segment,
             ' so it is numbered SegmentCount. Segments(SegmentCount − 1) requires at least one
             ' segment.
-            TheCrc = "TP" & Format(Route.SegmentCount, "00")
+            TpText = "TP" & Format(Route.SegmentCount, "00")
             If TpSetting.IsInfoEnable Then
                 If IsMastDatumAvail Then
                     With Route.Segments(Route.SegmentCount - 1)
-                        TheCrc = TheCrc & vbCrLf & FormatNumber(.EndPoint.X, 2, TriState.True, TriState.False, TriState.False) & "mE  "
-                        TheCrc = TheCrc & FormatNumber(.EndPoint.Y, 2, TriState.True, TriState.False, TriState.False) & "mN"
-                        TheCrc = TheCrc & vbCrLf & FormatDMS(.EndPoint.Lon, cf, cs, cd, False)
-                        TheCrc = TheCrc & "  " & FormatDMS(.EndPoint.Lat, cf, cs, cd, True)
-                        TheCrc = TheCrc & vbCrLf & "FKP:" & FormatNumber(.EndPoint.FKP / 1000, 3, TriState.True, TriState.False, TriState.False)
-                        TheCrc = TheCrc & "  RKP:" & FormatNumber(.EndPoint.RKP / 1000, 3, TriState.True, TriState.False, TriState.False)
-                        TheCrc = TheCrc & vbCrLf & "EFKP:" & FormatNumber(.EndPoint.EllFKP / 1000, 3, TriState.True, TriState.False, TriState.False)
-                        TheCrc = TheCrc & "  ERKP:" & FormatNumber(.EndPoint.EllRKP / 1000, 3, TriState.True, TriState.False, TriState.False)
+                        TpText = TpText & vbCrLf & FormatNumber(.EndPoint.X, 2, TriState.True, TriState.False, TriState.False) & "mE  "
+                        TpText = TpText & FormatNumber(.EndPoint.Y, 2, TriState.True, TriState.False, TriState.False) & "mN"
+                        TpText = TpText & vbCrLf & FormatDMS(.EndPoint.Lon, cf, cs, cd, False)
+                        TpText = TpText & "  " & FormatDMS(.EndPoint.Lat, cf, cs, cd, True)
+                        TpText = TpText & vbCrLf & "FKP:" & FormatNumber(.EndPoint.FKP / 1000, 3, TriState.True, TriState.False, TriState.False)
+                        TpText = TpText & "  RKP:" & FormatNumber(.EndPoint.RKP / 1000, 3, TriState.True, TriState.False, TriState.False)
+                        TpText = TpText & vbCrLf & "EFKP:" & FormatNumber(.EndPoint.EllFKP / 1000, 3, TriState.True, TriState.False, TriState.False)
+                        TpText = TpText & "  ERKP:" & FormatNumber(.EndPoint.EllRKP / 1000, 3, TriState.True, TriState.False, TriState.False)
                     End With
                 Else
                     With Route.Segments(Route.SegmentCount - 1)
-                        TheCrc = TheCrc & vbCrLf & FormatNumber(.EndPoint.X, 2, TriState.True, TriState.False, TriState.False) & "mE  "
-                        TheCrc = TheCrc & FormatNumber(.EndPoint.Y, 2, TriState.True, TriState.False, TriState.False) & "mN"
-                        TheCrc = TheCrc & vbCrLf & "FKP:" & FormatNumber(.EndPoint.FKP / 1000, 3, TriState.True, TriState.False, TriState.False)
-                        TheCrc = TheCrc & "  RKP:" & FormatNumber(.EndPoint.RKP / 1000, 3, TriState.True, TriState.False, TriState.False)
+                        TpText = TpText & vbCrLf & FormatNumber(.EndPoint.X, 2, TriState.True, TriState.False, TriState.False) & "mE  "
+                        TpText = TpText & FormatNumber(.EndPoint.Y, 2, TriState.True, TriState.False, TriState.False) & "mN"
+                        TpText = TpText & vbCrLf & "FKP:" & FormatNumber(.EndPoint.FKP / 1000, 3, TriState.True, TriState.False, TriState.False)
+                        TpText = TpText & "  RKP:" & FormatNumber(.EndPoint.RKP / 1000, 3, TriState.True, TriState.False, TriState.False)
                     End With
                 End If
             End If
@@ -320,40 +320,40 @@ Module PreviewFunctions
             Else
                 TextOffset = -CSng(TpSetting.FontSize / 2 / BmpMpP)
             End If
-            If tVfont.Size > 1 Then MyDwg.DrawString(TheCrc, tVfont, VrepBrush, 0, TextOffset)
+            If tVfont.Size > 1 Then MyDwg.DrawString(TpText, tVfont, VrepBrush, 0, TextOffset)
             MyDwg.ResetTransform()
             tVfont.Dispose()
         Else
-            TheCrc = "TP" & Format(Route.SegmentCount, "00")
+            TpText = "TP" & Format(Route.SegmentCount, "00")
             tVfont2 = New Font("Microsoft Sans Serif", 10, FontStyle.Bold, GraphicsUnit.Pixel)
             TLoc.X = CInt((Route.Segments(Route.SegmentCount - 1).EndPoint.X - BmpRange.Xmin) / BmpMpP)
             TLoc.Y = CInt((-(Route.Segments(Route.SegmentCount - 1).EndPoint.Y - BmpRange.Ymax)) / BmpMpP)
             MyDwg.FillEllipse(Brushes.Black, TLoc.X - 3, TLoc.Y - 3, 7, 7)
-            MyDwg.DrawString(TheCrc, tVfont2, Brushes.Black, TLoc.X + 2, TLoc.Y)
+            MyDwg.DrawString(TpText, tVfont2, Brushes.Black, TLoc.X + 2, TLoc.Y)
             tVfont2.Dispose()
         End If
 
         ' Segments are drawn after all marks and labels, so the route line lies on top of them.
         ' The KP flags follow and lie on top of the route.
-        For KPindex = 0 To Route.SegmentCount - 1
+        For SegIndex = 0 To Route.SegmentCount - 1
             Dim RteColor As Pen = New Pen(KPcolor(TpSetting.RteColor))
-            StartPoint.X = CInt((Route.Segments(KPindex).StartPoint.X - BmpRange.Xmin) / BmpMpP)
-            StartPoint.Y = CInt(-(Route.Segments(KPindex).StartPoint.Y - BmpRange.Ymax) / BmpMpP)
-            EndPoint.X = CInt((Route.Segments(KPindex).EndPoint.X - BmpRange.Xmin) / BmpMpP)
-            EndPoint.Y = CInt(-(Route.Segments(KPindex).EndPoint.Y - BmpRange.Ymax) / BmpMpP)
-            If Route.Segments(KPindex).IsLine Then
+            StartPoint.X = CInt((Route.Segments(SegIndex).StartPoint.X - BmpRange.Xmin) / BmpMpP)
+            StartPoint.Y = CInt(-(Route.Segments(SegIndex).StartPoint.Y - BmpRange.Ymax) / BmpMpP)
+            EndPoint.X = CInt((Route.Segments(SegIndex).EndPoint.X - BmpRange.Xmin) / BmpMpP)
+            EndPoint.Y = CInt(-(Route.Segments(SegIndex).EndPoint.Y - BmpRange.Ymax) / BmpMpP)
+            If Route.Segments(SegIndex).IsLine Then
                 MyDwg.DrawLine(RteColor, StartPoint, EndPoint)
 
             Else 'draw arc
-                CurveRadiousMpp = Route.Segments(KPindex).Radious 'calculate
-                Curve1.X = Route.Segments(KPindex).StartPoint.X
-                Curve1.Y = Route.Segments(KPindex).StartPoint.Y
-                Curve2.X = Route.Segments(KPindex).EndPoint.X
-                Curve2.Y = Route.Segments(KPindex).EndPoint.Y
+                CurveRadius = Route.Segments(SegIndex).Radious 'calculate
+                Curve1.X = Route.Segments(SegIndex).StartPoint.X
+                Curve1.Y = Route.Segments(SegIndex).StartPoint.Y
+                Curve2.X = Route.Segments(SegIndex).EndPoint.X
+                Curve2.Y = Route.Segments(SegIndex).EndPoint.Y
                 ChordLength = Math.Sqrt((Curve1.X - Curve2.X) ^ 2 + (Curve1.Y - Curve2.Y) ^ 2)
-                SegmAngle = CSng(2 * Math.Asin(ChordLength / 2 / CurveRadiousMpp))
+                SegmAngle = CSng(2 * Math.Asin(ChordLength / 2 / CurveRadius))
                 RadChordHead = CSng(EMath.CalcHeading(Curve1, Curve2))
-                If Route.Segments(KPindex).IsBendLeft Then
+                If Route.Segments(SegIndex).IsBendLeft Then
                     ' Same start-to-centre direction as for the labels: chord heading ± (π/2 −
                     ' θ/2).
                     adfAngleRad0 = RadChordHead + (2 * Math.PI - SegmAngle) / 2 - (Math.PI / 2)
@@ -371,18 +371,18 @@ Module PreviewFunctions
                 adfAngleRad1 = AngleFit2pi(adfAngleRad1, True)
                 ' Going R along the start-to-centre direction lands on the curve centre. The arc's
                 ' bounding square is that centre ± R.
-                FlagInfo = EMath.RangeBearing(Curve1, CurveRadiousMpp, adfAngleRad0, True)
-                CrvCtrl.X = CInt((FlagInfo.X - CurveRadiousMpp - BmpRange.Xmin) / BmpMpP)
+                ArcCenter = EMath.RangeBearing(Curve1, CurveRadius, adfAngleRad0, True)
+                CrvCtrl.X = CInt((ArcCenter.X - CurveRadius - BmpRange.Xmin) / BmpMpP)
                 ' The top edge uses centre.Y + R because world Y grows upward while bitmap rows
                 ' grow downward. Example: R = 100 at 2 units per pixel gives a 100 × 100 pixel
                 ' square.
-                CrvCtrl.Y = CInt(-(FlagInfo.Y + CurveRadiousMpp - BmpRange.Ymax) / BmpMpP)
-                CrvCtrl.Width = CInt(CurveRadiousMpp * 2 / BmpMpP)
-                CrvCtrl.Height = CInt(CurveRadiousMpp * 2 / BmpMpP)
+                CrvCtrl.Y = CInt(-(ArcCenter.Y + CurveRadius - BmpRange.Ymax) / BmpMpP)
+                CrvCtrl.Width = CInt(CurveRadius * 2 / BmpMpP)
+                CrvCtrl.Height = CInt(CurveRadius * 2 / BmpMpP)
                 MyDwg.DrawArc(RteColor, CrvCtrl, CSng(RadDeg(adfAngleRad1)), CSng(RadDeg(SegmAngle)))
             End If
             RteColor.Dispose()
-        Next KPindex
+        Next SegIndex
 
         'draw KP flags
         If frmMain.cbGFKPactive.Checked Then
@@ -461,8 +461,8 @@ Module PreviewFunctions
         Return True
     End Function
 
-    Public Function KPcolor(ByVal colorstring As ColorNames) As Color
-        Select Case colorstring
+    Public Function KPcolor(ByVal colorName As ColorNames) As Color
+        Select Case colorName
             Case ColorNames.Black
                 Return Color.Black
             Case ColorNames.Blue
