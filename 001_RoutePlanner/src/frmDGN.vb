@@ -133,13 +133,6 @@ Public Class frmDGN
             ' MicroStation's main window is minimised while the commands are sent.
             Dim MyDGNproc As System.Diagnostics.Process = Process.GetProcessById(dgn.ProcessID)
             ShowWindow(MyDGNproc.MainWindowHandle, SHOW_WINDOW.SW_FORCEMINIMIZE)
-            Dim bla As MsdAngleMode = dgn.ActiveSettings.AngleMode
-            Dim blu As MsdAngleFormat = dgn.ActiveSettings.AngleFormat
-            Dim bla1 As Level = dgn.ActiveSettings.Level
-            Dim blu1 As Integer = dgn.ActiveSettings.Color
-            Dim bla2 As MicroStationDGN.LineStyle = dgn.ActiveSettings.LineStyle
-            Dim blu2 As Integer = dgn.ActiveSettings.LineWeight
-            Dim bla4 As TextStyle = dgn.ActiveSettings.TextStyle
 
             ' The angle settings are switched before any drawing, so that text angles assigned
             ' later from radian headings are read in radians.
@@ -155,20 +148,20 @@ Public Class frmDGN
             Me.Height = 435
             Me.Update()
 
-            Dim Frgfkp, cpgfkp, ipgfkp, ChngHdg, PrevHdg As Double
+            Dim HdgIn, HdgOut As Double
             Dim gfkp As Integer
-            Dim indTP, IndCP, IndIP, LastKP, ForGFKP, RevGFKP As Integer
+            Dim indTP, IndCP, LastKP, LastEKP As Integer
             Dim label As String
 
             ' LastKP is the last index of GFKPlist. Both the forward and reverse projected blocks
             ' step up to it.
             LastKP = GFKPlist.Count - 1
-            ' ForGFKP is the last index of EFKPlist. Both ellipsoidal blocks use it, so ERKPlist
+            ' LastEKP is the last index of EFKPlist. Both ellipsoidal blocks use it, so ERKPlist
             ' must have at least as many points as EFKPlist.
             If IsEFKPAvail = True Then
-                ForGFKP = EFKPlist.Count - 1
+                LastEKP = EFKPlist.Count - 1
             Else
-                ForGFKP = 0
+                LastEKP = 0
             End If
             ' Each flag array holds one flag per interval step plus one end flag. For example,
             ' LastKP = 2500 with Interval = 1000 gives Floor(2.5) + 1 = 3, and ReDim(3) makes
@@ -177,8 +170,8 @@ Public Class frmDGN
             ' divisor here and the Step of the loops below.
             indGFKP = CInt(Math.Floor(LastKP / GFKPprop.Interval)) + 1
             IndGRKP = CInt(Math.Floor(LastKP / GRKPprop.Interval)) + 1
-            IndEFKP = CInt(Math.Floor(ForGFKP / EFKPprop.Interval)) + 1
-            IndERKP = CInt(Math.Floor(ForGFKP / ERKPprop.Interval)) + 1
+            IndEFKP = CInt(Math.Floor(LastEKP / EFKPprop.Interval)) + 1
+            IndERKP = CInt(Math.Floor(LastEKP / ERKPprop.Interval)) + 1
 
             ReDim GFflags(indGFKP)
             ReDim GRflags(IndGRKP)
@@ -204,15 +197,15 @@ Public Class frmDGN
                         ' The heading at a KP is the mean of the incoming and outgoing headings,
                         ' half way along the turn from one to the other. At index 0 both are the outgoing heading; at the last index both are
                         ' the incoming one.
-                        Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(counter - 1), GFKPlist(counter))
-                        cpgfkp = jaktools.EMath.CalcHeading(GFKPlist(Math.Min(counter, LastKP - 1)), GFKPlist(Math.Min(counter + 1, LastKP)))
+                        HdgIn = jaktools.EMath.CalcHeading(GFKPlist(counter - 1), GFKPlist(counter))
+                        HdgOut = jaktools.EMath.CalcHeading(GFKPlist(Math.Min(counter, LastKP - 1)), GFKPlist(Math.Min(counter + 1, LastKP)))
                     Else
-                        Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(counter), GFKPlist(counter + 1))
-                        cpgfkp = jaktools.EMath.CalcHeading(GFKPlist(counter), GFKPlist(counter + 1))
+                        HdgIn = jaktools.EMath.CalcHeading(GFKPlist(counter), GFKPlist(counter + 1))
+                        HdgOut = jaktools.EMath.CalcHeading(GFKPlist(counter), GFKPlist(counter + 1))
                     End If
                     ' The flag stands perpendicular to the route, at heading + Pi/2. Side turns it
                     ' by Pi to the other side of the line.
-                    GFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(MeanHeading(Frgfkp, cpgfkp) + Math.PI / 2, True)
+                    GFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(MeanHeading(HdgIn, HdgOut) + Math.PI / 2, True)
                     If GFKPprop.Side Then
                         GFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(GFflags(indGFKP).FlagHeading - Math.PI, True)
                     End If
@@ -227,10 +220,10 @@ Public Class frmDGN
                 Next
                 ' The end flag has no following point, so it uses only the incoming heading. The
                 ' list needs at least two points.
-                Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(LastKP - 1), GFKPlist(LastKP))
+                HdgIn = jaktools.EMath.CalcHeading(GFKPlist(LastKP - 1), GFKPlist(LastKP))
                 ' When LastKP is an exact multiple of the interval, the loop's last flag and this
                 ' end flag share the same point and label.
-                GFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(Frgfkp + Math.PI / 2, True)
+                GFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(HdgIn + Math.PI / 2, True)
                 If GFKPprop.Side Then
                     GFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(GFflags(indGFKP).FlagHeading - Math.PI, True)
                 End If
@@ -246,14 +239,14 @@ Public Class frmDGN
                 indGFKP = 0
                 For counter = 0 To LastKP Step GRKPprop.Interval
                     If counter > 0 Then
-                        Frgfkp = jaktools.EMath.CalcHeading(GRKPlist(counter - 1), GRKPlist(counter))
-                        cpgfkp = jaktools.EMath.CalcHeading(GRKPlist(Math.Min(counter, LastKP - 1)), GRKPlist(Math.Min(counter + 1, LastKP)))
+                        HdgIn = jaktools.EMath.CalcHeading(GRKPlist(counter - 1), GRKPlist(counter))
+                        HdgOut = jaktools.EMath.CalcHeading(GRKPlist(Math.Min(counter, LastKP - 1)), GRKPlist(Math.Min(counter + 1, LastKP)))
                     Else
-                        Frgfkp = jaktools.EMath.CalcHeading(GRKPlist(counter), GRKPlist(counter + 1))
-                        cpgfkp = jaktools.EMath.CalcHeading(GRKPlist(counter), GRKPlist(counter + 1))
+                        HdgIn = jaktools.EMath.CalcHeading(GRKPlist(counter), GRKPlist(counter + 1))
+                        HdgOut = jaktools.EMath.CalcHeading(GRKPlist(counter), GRKPlist(counter + 1))
                     End If
 
-                    GRflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(MeanHeading(Frgfkp, cpgfkp) + Math.PI / 2, True)
+                    GRflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(MeanHeading(HdgIn, HdgOut) + Math.PI / 2, True)
                     If GRKPprop.Side Then
                         GRflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(GRflags(indGFKP).FlagHeading - Math.PI, True)
                     End If
@@ -263,8 +256,8 @@ Public Class frmDGN
                     PopulateFlag(GRKPprop, GRflags(indGFKP))
                     indGFKP += 1
                 Next
-                Frgfkp = jaktools.EMath.CalcHeading(GRKPlist(LastKP - 1), GRKPlist(LastKP))
-                GRflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(Frgfkp + Math.PI / 2, True)
+                HdgIn = jaktools.EMath.CalcHeading(GRKPlist(LastKP - 1), GRKPlist(LastKP))
+                GRflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(HdgIn + Math.PI / 2, True)
                 If GRKPprop.Side Then
                     GRflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(GRflags(indGFKP).FlagHeading - Math.PI, True)
                 End If
@@ -276,15 +269,15 @@ Public Class frmDGN
 
             If CheckBox3.Checked Then
                 indGFKP = 0
-                For counter = 0 To ForGFKP Step EFKPprop.Interval
+                For counter = 0 To LastEKP Step EFKPprop.Interval
                     If counter > 0 Then
-                        Frgfkp = jaktools.EMath.CalcHeading(EFKPlist(counter - 1), EFKPlist(counter))
-                        cpgfkp = jaktools.EMath.CalcHeading(EFKPlist(Math.Min(counter, ForGFKP - 1)), EFKPlist(Math.Min(counter + 1, ForGFKP)))
+                        HdgIn = jaktools.EMath.CalcHeading(EFKPlist(counter - 1), EFKPlist(counter))
+                        HdgOut = jaktools.EMath.CalcHeading(EFKPlist(Math.Min(counter, LastEKP - 1)), EFKPlist(Math.Min(counter + 1, LastEKP)))
                     Else
-                        Frgfkp = jaktools.EMath.CalcHeading(EFKPlist(counter), EFKPlist(counter + 1))
-                        cpgfkp = jaktools.EMath.CalcHeading(EFKPlist(counter), EFKPlist(counter + 1))
+                        HdgIn = jaktools.EMath.CalcHeading(EFKPlist(counter), EFKPlist(counter + 1))
+                        HdgOut = jaktools.EMath.CalcHeading(EFKPlist(counter), EFKPlist(counter + 1))
                     End If
-                    EFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(MeanHeading(Frgfkp, cpgfkp) + Math.PI / 2, True)
+                    EFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(MeanHeading(HdgIn, HdgOut) + Math.PI / 2, True)
                     If EFKPprop.Side Then
                         EFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(EFflags(indGFKP).FlagHeading - Math.PI, True)
                     End If
@@ -294,29 +287,29 @@ Public Class frmDGN
                     PopulateFlag(EFKPprop, EFflags(indGFKP))
                     indGFKP += 1
                 Next
-                Frgfkp = jaktools.EMath.CalcHeading(EFKPlist(ForGFKP - 1), EFKPlist(ForGFKP))
-                EFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(Frgfkp + Math.PI / 2, True)
+                HdgIn = jaktools.EMath.CalcHeading(EFKPlist(LastEKP - 1), EFKPlist(LastEKP))
+                EFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(HdgIn + Math.PI / 2, True)
                 If EFKPprop.Side Then
                     EFflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(EFflags(indGFKP).FlagHeading - Math.PI, True)
                 End If
-                EFflags(indGFKP).LabelString = FormatNumber(ForGFKP / 1000, EFKPprop.Decimals, True, False, False)
+                EFflags(indGFKP).LabelString = FormatNumber(LastEKP / 1000, EFKPprop.Decimals, True, False, False)
                 EFflags(indGFKP).LabelHeading = LabelHdg(EFKPprop.Rotation, EFflags(indGFKP).FlagHeading)
-                EFflags(indGFKP).BasePoint1 = RoutePoint2Point3D(EFKPlist(ForGFKP))
+                EFflags(indGFKP).BasePoint1 = RoutePoint2Point3D(EFKPlist(LastEKP))
                 PopulateFlag(EFKPprop, EFflags(indGFKP))
             End If
 
 
             If CheckBox4.Checked Then
                 indGFKP = 0
-                For counter = 0 To ForGFKP Step ERKPprop.Interval
+                For counter = 0 To LastEKP Step ERKPprop.Interval
                     If counter > 0 Then
-                        Frgfkp = jaktools.EMath.CalcHeading(ERKPlist(counter - 1), ERKPlist(counter))
-                        cpgfkp = jaktools.EMath.CalcHeading(ERKPlist(Math.Min(counter, ForGFKP - 1)), ERKPlist(Math.Min(counter + 1, ForGFKP)))
+                        HdgIn = jaktools.EMath.CalcHeading(ERKPlist(counter - 1), ERKPlist(counter))
+                        HdgOut = jaktools.EMath.CalcHeading(ERKPlist(Math.Min(counter, LastEKP - 1)), ERKPlist(Math.Min(counter + 1, LastEKP)))
                     Else
-                        Frgfkp = jaktools.EMath.CalcHeading(ERKPlist(counter), ERKPlist(counter + 1))
-                        cpgfkp = jaktools.EMath.CalcHeading(ERKPlist(counter), ERKPlist(counter + 1))
+                        HdgIn = jaktools.EMath.CalcHeading(ERKPlist(counter), ERKPlist(counter + 1))
+                        HdgOut = jaktools.EMath.CalcHeading(ERKPlist(counter), ERKPlist(counter + 1))
                     End If
-                    ERflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(MeanHeading(Frgfkp, cpgfkp) + Math.PI / 2, True)
+                    ERflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(MeanHeading(HdgIn, HdgOut) + Math.PI / 2, True)
                     If ERKPprop.Side Then
                         ERflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(ERflags(indGFKP).FlagHeading - Math.PI, True)
                     End If
@@ -326,14 +319,14 @@ Public Class frmDGN
                     PopulateFlag(ERKPprop, ERflags(indGFKP))
                     indGFKP += 1
                 Next
-                Frgfkp = jaktools.EMath.CalcHeading(ERKPlist(ForGFKP - 1), ERKPlist(ForGFKP))
-                ERflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(Frgfkp + Math.PI / 2, True)
+                HdgIn = jaktools.EMath.CalcHeading(ERKPlist(LastEKP - 1), ERKPlist(LastEKP))
+                ERflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(HdgIn + Math.PI / 2, True)
                 If ERKPprop.Side Then
                     ERflags(indGFKP).FlagHeading = jaktools.EMath.AngleFit2pi(ERflags(indGFKP).FlagHeading - Math.PI, True)
                 End If
-                ERflags(indGFKP).LabelString = FormatNumber(ForGFKP / 1000, ERKPprop.Decimals, True, False, False)
+                ERflags(indGFKP).LabelString = FormatNumber(LastEKP / 1000, ERKPprop.Decimals, True, False, False)
                 ERflags(indGFKP).LabelHeading = LabelHdg(ERKPprop.Rotation, ERflags(indGFKP).FlagHeading)
-                ERflags(indGFKP).BasePoint1 = RoutePoint2Point3D(ERKPlist(ForGFKP))
+                ERflags(indGFKP).BasePoint1 = RoutePoint2Point3D(ERKPlist(LastEKP))
                 PopulateFlag(ERKPprop, ERflags(indGFKP))
             End If
 
@@ -347,9 +340,9 @@ Public Class frmDGN
                         ' The truncated start FKP is used as an index into GFKPlist, and the
                         ' neighbours on both sides are read; index 0 stands in for -1 at the start.
                         gfkp = Math.Truncate(ActiveRoute.Segments(indTP).StartPoint.FKP)
-                        Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(Math.Max(gfkp - 1, 0)), GFKPlist(Math.Max(gfkp, 1)))
-                        cpgfkp = jaktools.EMath.CalcHeading(GFKPlist(gfkp), GFKPlist(gfkp + 1))
-                        TpMarks(indTP).MarkHeading = jaktools.EMath.AngleFit2pi(MeanHeading(Frgfkp, cpgfkp) - Math.PI / 2, True)
+                        HdgIn = jaktools.EMath.CalcHeading(GFKPlist(Math.Max(gfkp - 1, 0)), GFKPlist(Math.Max(gfkp, 1)))
+                        HdgOut = jaktools.EMath.CalcHeading(GFKPlist(gfkp), GFKPlist(gfkp + 1))
+                        TpMarks(indTP).MarkHeading = jaktools.EMath.AngleFit2pi(MeanHeading(HdgIn, HdgOut) - Math.PI / 2, True)
                     End If
                     TpMarks(indTP).BasePoint = ActiveRoute.Segments(indTP).StartPoint
                     PopulateMark(TPprop, TpMarks(indTP))
@@ -375,10 +368,10 @@ Public Class frmDGN
                     TpMarks(ActiveRoute.SegmentCount).MarkHeading = 0
                 Else
                     gfkp = Math.Truncate(ActiveRoute.Segments(ActiveRoute.SegmentCount - 1).EndPoint.FKP)
-                    Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(gfkp - 1), GFKPlist(gfkp))
+                    HdgIn = jaktools.EMath.CalcHeading(GFKPlist(gfkp - 1), GFKPlist(gfkp))
                     ' The route ends here, so the outgoing leg is the incoming one.
-                    cpgfkp = Frgfkp
-                    TpMarks(ActiveRoute.SegmentCount).MarkHeading = jaktools.EMath.AngleFit2pi(MeanHeading(Frgfkp, cpgfkp) - Math.PI / 2, True)
+                    HdgOut = HdgIn
+                    TpMarks(ActiveRoute.SegmentCount).MarkHeading = jaktools.EMath.AngleFit2pi(MeanHeading(HdgIn, HdgOut) - Math.PI / 2, True)
                 End If
                 ' The end mark sits on the end point of the last segment.
                 TpMarks(ActiveRoute.SegmentCount).BasePoint = ActiveRoute.Segments(ActiveRoute.SegmentCount - 1).EndPoint
@@ -411,9 +404,9 @@ Public Class frmDGN
                             TpMarks(IndCP).MarkHeading = 0
                         Else
                             gfkp = Math.Truncate(ActiveRoute.Segments(indTP).StartPoint.FKP)
-                            Frgfkp = jaktools.EMath.CalcHeading(GFKPlist(Math.Max(gfkp - 1, 0)), GFKPlist(Math.Max(gfkp, 1)))
-                            cpgfkp = jaktools.EMath.CalcHeading(GFKPlist(gfkp), GFKPlist(gfkp + 1))
-                            TpMarks(IndCP).MarkHeading = jaktools.EMath.AngleFit2pi(MeanHeading(Frgfkp, cpgfkp) - Math.PI / 2, True)
+                            HdgIn = jaktools.EMath.CalcHeading(GFKPlist(Math.Max(gfkp - 1, 0)), GFKPlist(Math.Max(gfkp, 1)))
+                            HdgOut = jaktools.EMath.CalcHeading(GFKPlist(gfkp), GFKPlist(gfkp + 1))
+                            TpMarks(IndCP).MarkHeading = jaktools.EMath.AngleFit2pi(MeanHeading(HdgIn, HdgOut) - Math.PI / 2, True)
                         End If
                         TpMarks(IndCP + 1).MarkHeading = TpMarks(IndCP).MarkHeading
 
