@@ -66,7 +66,7 @@ Public Class frmKML
         Dim inv As Globalization.CultureInfo = Globalization.CultureInfo.InvariantCulture
         Dim doc As XDocument
         Dim DocKml As XElement
-        Dim eFolder As XElement
+        Dim eDocument As XElement
         Dim eStyle As XElement, eStyleIconTP As XElement
         Dim eStyleLineRte As XElement
         Dim eStyleLineGFKP As XElement, eStyleIconGFKP As XElement, eStyleLabelGFKP As XElement
@@ -75,7 +75,6 @@ Public Class frmKML
         Dim eStyleLineERKP As XElement, eStyleIconERKP As XElement, eStyleLabelERKP As XElement
 
 
-        '2. bagian ke-3: style
         ColorName = WebColor(Me.TPprop.TPColor)
         ' Each colour is converted once here, and every Style element below reuses the string.
         Dim ColorNameRte As String = WebColor(Me.TPprop.RteColor)
@@ -86,14 +85,13 @@ Public Class frmKML
         ErkpColor = WebColor(Me.ERKPprop.Color)
 
         'DocKml
-        '1.1 bagian awal
         doc = New XDocument()
 
         DocKml = New XElement("kml")
 
 
-        eFolder = New XElement("Document")
-        eFolder.Add(New XElement("name", "RoutePlanner"))
+        eDocument = New XElement("Document")
+        eDocument.Add(New XElement("name", "RoutePlanner"))
 
         eStyle = New XElement("Style")
         ' Style ids must match the styleUrl values used on the placemarks, such as "#Points" for
@@ -107,11 +105,8 @@ Public Class frmKML
 
         eStyle.Add(eStyleIconTP)
 
-        '   4. Folder Route
 
-        '1. bagian awal
 
-        '2. bagian ke-3: style
         Dim eStyleRte As New XElement("Style")
         eStyleRte.SetAttributeValue("id", "Route")
 
@@ -122,7 +117,6 @@ Public Class frmKML
         eStyleRte.Add(eStyleLineRte)
 
         '   GFKP
-        '2. bagian ke-3: style
         Dim eStyleGFKP As New XElement("Style")
         eStyleGFKP.SetAttributeValue("id", "GFKP")
 
@@ -143,7 +137,6 @@ Public Class frmKML
         eStyleGFKP.Add(eStyleLineGFKP)
 
         'GRKP
-        '2. bagian ke-3: style
         Dim eStyleGRKP As New XElement("Style")
         eStyleGRKP.SetAttributeValue("id", "GRKP")
 
@@ -165,7 +158,6 @@ Public Class frmKML
         eStyleGRKP.Add(eStyleLineGRKP)
 
         'EFKP
-        '2. bagian ke-3: style
         Dim eStyleEFKP As New XElement("Style")
         eStyleEFKP.SetAttributeValue("id", "EFKP")
 
@@ -187,7 +179,6 @@ Public Class frmKML
         eStyleEFKP.Add(eStyleLineEFKP)
 
         'ERKP
-        '2. bagian ke-3: style
         Dim eStyleERKP As New XElement("Style")
         eStyleERKP.SetAttributeValue("id", "ERKP")
 
@@ -210,12 +201,12 @@ Public Class frmKML
 
         ' All styles go into the Document before any folder so that the styleUrl references
         ' resolve.
-        eFolder.Add(eStyle)
-        eFolder.Add(eStyleRte)
-        eFolder.Add(eStyleGFKP)
-        eFolder.Add(eStyleGRKP)
-        eFolder.Add(eStyleEFKP)
-        eFolder.Add(eStyleERKP)
+        eDocument.Add(eStyle)
+        eDocument.Add(eStyleRte)
+        eDocument.Add(eStyleGFKP)
+        eDocument.Add(eStyleGRKP)
+        eDocument.Add(eStyleEFKP)
+        eDocument.Add(eStyleERKP)
 
         Me.BgwExport.ReportProgress(5)
         '3. TP
@@ -273,12 +264,10 @@ Public Class frmKML
         BgwExport.ReportProgress(10)
 
         '   4. Folder Route
-        '1. bagian awal
         Dim ePlacemarkRte As New XElement("Placemark")
         ePlacemarkRte.Add(New XElement("name", "Route"))
         ePlacemarkRte.Add(New XElement("styleUrl", "#Route"))
 
-        '2. bagian ke-3
         Dim eMulti As New XElement("MultiGeometry")
         Dim eLineStringRte As XElement
         Dim coordinat As String = ""
@@ -317,11 +306,10 @@ Public Class frmKML
         ' it.
         eFolderTP.Add(ePlacemarkRte)
 
-        eFolder.Add(eFolderTP)
+        eDocument.Add(eFolderTP)
         BgwExport.ReportProgress(20)
 
         '   5. Folder GFKP
-        '1. bagian awal
         Dim eFolderGFKP As New XElement("Folder")
         eFolderGFKP.Add(New XElement("name", "Grid Forward K.P."))
 
@@ -332,7 +320,6 @@ Public Class frmKML
             Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
             Pgeo = XYZ2LL(Wgs84, Pxyzt)
 
-            '2. bagian ke-3: Placemark
             eFolderGFKP.Add(New XElement("Placemark"))
             ' The index is divided by 1000 and shown with three decimals, so pt = 2500 gives
             ' "G.F.K.P. 2.500".
@@ -352,11 +339,10 @@ Public Class frmKML
         eFolderGFKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#GFKP"))
         eFolderGFKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0")))
 
-        eFolder.Add(eFolderGFKP)
+        eDocument.Add(eFolderGFKP)
         BgwExport.ReportProgress(40)
 
         '6. Folder GRKP
-        '1. bagian awal
         Dim eFolderGRKP As New XElement("Folder")
         eFolderGRKP.Add(New XElement("name", "Grid Reverse K.P."))
 
@@ -367,7 +353,6 @@ Public Class frmKML
             Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
             Pgeo = XYZ2LL(Wgs84, Pxyzt)
 
-            '2. bagian ke-3: Placemark
             eFolderGRKP.Add(New XElement("Placemark"))
             eFolderGRKP.Descendants("Placemark").Last.Add(New XElement("name", "G.R.K.P. " & Format(pt / 1000, "0.000")))
             eFolderGRKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#GRKP"))
@@ -384,11 +369,10 @@ Public Class frmKML
         eFolderGRKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#GRKP"))
         eFolderGRKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0")))
 
-        eFolder.Add(eFolderGRKP)
+        eDocument.Add(eFolderGRKP)
 
         BgwExport.ReportProgress(60)
         '7. Folder EFKP
-        '1. bagian awal
         Dim eFolderEFKP As New XElement("Folder")
         eFolderEFKP.Add(New XElement("name", "Ellipsoidal Forward K.P."))
 
@@ -398,7 +382,6 @@ Public Class frmKML
             Pgeo.X = Me.EFKP(pt).Lon : Pgeo.Y = Me.EFKP(pt).Lat : Pgeo.Z = 0.0
             Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
             Pgeo = XYZ2LL(Wgs84, Pxyzt)
-            '2. bagian ke-3: Placemark
             eFolderEFKP.Add(New XElement("Placemark"))
             eFolderEFKP.Descendants("Placemark").Last.Add(New XElement("name", "E.F.K.P. " & Format(pt / 1000, "0.000")))
             eFolderEFKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#EFKP"))
@@ -415,10 +398,9 @@ Public Class frmKML
         eFolderEFKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#EFKP"))
         eFolderEFKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0")))
 
-        eFolder.Add(eFolderEFKP)
+        eDocument.Add(eFolderEFKP)
         BgwExport.ReportProgress(80)
         '8. Folder ERKP
-        '1. bagian awal
         Dim eFolderERKP As New XElement("Folder")
         eFolderERKP.Add(New XElement("name", "Ellipsoidal Reverse K.P."))
 
@@ -427,7 +409,6 @@ Public Class frmKML
             Pgeo.X = Me.ERKP(pt).Lon : Pgeo.Y = Me.ERKP(pt).Lat : Pgeo.Z = 0.0
             Pxyz = LL2XYZ(Me.Ellips, Pgeo) : Pxyzt = XYZ2XYZ(Me.ConvParam, Pxyz, True)
             Pgeo = XYZ2LL(Wgs84, Pxyzt)
-            '2. bagian ke-3: Placemark
             eFolderERKP.Add(New XElement("Placemark"))
             eFolderERKP.Descendants("Placemark").Last.Add(New XElement("name", "E.R.K.P. " & Format(pt / 1000, "0.000")))
             eFolderERKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#ERKP"))
@@ -443,14 +424,14 @@ Public Class frmKML
         eFolderERKP.Descendants("Placemark").Last.Add(New XElement("styleUrl", "#ERKP"))
         eFolderERKP.Descendants("Placemark").Last.Add(New XElement("Point", New XElement("coordinates", RadDeg(Pgeo.X).ToString(inv) & "," & RadDeg(Pgeo.Y).ToString(inv) & ",0")))
 
-        eFolder.Add(eFolderERKP)
+        eDocument.Add(eFolderERKP)
         ' Progress is reported only between folders, so the bar jumps in fixed steps: 5, 10, 20,
         ' 40, 60, 80 and 100.
         BgwExport.ReportProgress(100)
 
         '-------------------------------------------------------
         'Simpan Ke Bentukan File
-        DocKml.Add(eFolder)
+        DocKml.Add(eDocument)
 
         doc.Add(DocKml)
         ' The whole tree is built in memory first and written in one call, replacing any file
