@@ -4,12 +4,8 @@ Option Infer Off
 Imports jaktools
 Imports jaktools.Formattings
 Imports RoutePlanner.ColorNames
-Imports jaktools.EnumConst
 Imports RoutePlanner.PreviewFunctions
-Imports jaktools.ProjFunctions
-Imports jaktools.OtherFunctions
 Imports RoutePlanner.OtherFunctions
-Imports jaktools.DGNFunctions
 Imports RoutePlanner.DGNFunctions
 Imports Microsoft.Win32
 Imports jaktools.CrsFiles
@@ -46,7 +42,7 @@ Public Class frmMain
     ''' mpp is map units per screen pixel. Zoom changes only this value and pan changes only
     ''' centralcoord.
     ''' </summary>
-    Private mpp As Double ' Micron Per Point
+    Private mpp As Double ' Metre Per Pixel
     Private RouteRange As DataRange ' Data range of the active route
     ''' <summary>
     ''' Pixel (0,0) of dwgPanel corresponds to (Xmin, Ymax) of this range.
@@ -116,8 +112,8 @@ Public Class frmMain
         ' Only the first dropped file is used. With no file, strFile stays empty and the extension
         ' test below fails.
         Dim dataPresent() As String = e.Data.GetFormats
-        Dim unicodeLoc As Integer = Array.IndexOf(dataPresent, DataFormats.FileDrop)
-        Dim droppedFiles() As String = TryCast(e.Data.GetData(dataPresent(unicodeLoc), True), String())
+        Dim fileDropIndex As Integer = Array.IndexOf(dataPresent, DataFormats.FileDrop)
+        Dim droppedFiles() As String = TryCast(e.Data.GetData(dataPresent(fileDropIndex), True), String())
         Dim strFile As String = ""
         If droppedFiles IsNot Nothing AndAlso droppedFiles.Length > 0 Then strFile = droppedFiles(0)
 
@@ -195,7 +191,7 @@ Public Class frmMain
         Me.Icon = My.Resources.MoonStar1
         ' Location is the full path of the executable. Cutting at the last path separator keeps its
         ' folder, for example "...\RP\RoutePlanner.exe" becomes "...\RP".
-        refPath = System.Reflection.Assembly.GetEntryAssembly.Location ' Original
+        refPath = System.Reflection.Assembly.GetEntryAssembly.Location
         Dim pos As Integer
         pos = InStrRev(refPath, IO.Path.DirectorySeparatorChar)
         refPath = Microsoft.VisualBasic.Left(refPath, pos - 1)
@@ -231,7 +227,7 @@ Public Class frmMain
                 FwdKPprop.FontSize = 12.5                    ' Font Size
                 FwdKPprop.Interval = 500                 ' Interval between markers
                 FwdKPprop.Offset = 75.0R                   ' Numeric offset of marker text (m)
-                FwdKPprop.Rotation = 0.0R                   ' Rotation angle of marker text (deg)
+                FwdKPprop.Rotation = 0.0R                   ' Rotation angle of marker text (rad)
                 FwdKPprop.ShapeHeight = 75.0R                 ' Marker height
                 FwdKPprop.ShapeType = FlagType.Diamond    ' Shape type
                 FwdKPprop.ShapeWidth = 75.0R                 ' Marker width
@@ -245,7 +241,7 @@ Public Class frmMain
                 EFKPprop.ShapeWidth = 60.0R                 ' Marker width
                 EFKPprop.ShapeHeight = 35.0R                 ' Marker height
                 EFKPprop.Side = True                     ' Points on a side
-                EFKPprop.Rotation = 0.0R                   ' Rotation angle of marker text (deg)
+                EFKPprop.Rotation = 0.0R                   ' Rotation angle of marker text (rad)
                 EFKPprop.Decimals = 3                    ' Number of Decimals
                 EFKPprop.Color = Red                    ' Color for marker and text  
                 ERKPprop = EFKPprop                      ' Copy the same default.
@@ -263,7 +259,7 @@ Public Class frmMain
                 TPprop.TPColor = Black                    ' Turn point color
                 TPprop.InfoGdec = 2 ' Geodetic Info decimals
                 TPprop.InfoEdec = 2 ' Geodetic Info decimals
-                TPprop.InfoEformat = 0 ' Geodetic info format
+                TPprop.InfoEformat = DmsFormat.dd__mm__ss_ss ' Geodetic info format
                 SaveConf(ControlFile, FwdKPprop, RevKPprop, EFKPprop, ERKPprop, TPprop)
             End If
         Else
@@ -274,7 +270,7 @@ Public Class frmMain
             FwdKPprop.FontSize = 12.5                    ' Font Size
             FwdKPprop.Interval = 500                 ' Interval between markers
             FwdKPprop.Offset = 75.0R                   ' Numeric offset of marker text (m)
-            FwdKPprop.Rotation = 0.0R                   ' Rotation angle of marker text (deg)
+            FwdKPprop.Rotation = 0.0R                   ' Rotation angle of marker text (rad)
             FwdKPprop.ShapeHeight = 75.0R                 ' Marker height
             FwdKPprop.ShapeType = FlagType.Diamond    ' Shape type
             FwdKPprop.ShapeWidth = 75.0R                 ' Marker width
@@ -288,7 +284,7 @@ Public Class frmMain
             EFKPprop.ShapeWidth = 60.0R                 ' Marker width
             EFKPprop.ShapeHeight = 35.0R                 ' Marker height
             EFKPprop.Side = True                     ' Points on a side
-            EFKPprop.Rotation = 0.0R                   ' Rotation angle of marker text (deg)
+            EFKPprop.Rotation = 0.0R                   ' Rotation angle of marker text (rad)
             EFKPprop.Decimals = 3                    ' Number of Decimals
             EFKPprop.Color = Red                    ' Color for marker and text  
             ERKPprop = EFKPprop                      ' Copy the same default.
@@ -306,7 +302,7 @@ Public Class frmMain
             TPprop.TPColor = Black                    ' Turn point color
             TPprop.InfoGdec = 2 ' Geodetic Info decimals
             TPprop.InfoEdec = 2 ' Geodetic Info decimals
-            TPprop.InfoEformat = 0 ' Geodetic info format
+            TPprop.InfoEformat = DmsFormat.dd__mm__ss_ss ' Geodetic info format
             SaveConf(ControlFile, FwdKPprop, RevKPprop, EFKPprop, ERKPprop, TPprop)
         End If
         ' Initial Setttings to Disable
@@ -1169,7 +1165,7 @@ Public Class frmMain
 
     Private Sub tsItemExpTxt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsItemExpTxt.Click
         ' Only the forward grid list is passed for the text listing.
-        Dim frmExp As New frmListing(ActiveRoute, GFKPlist, IsMastDef, IsREfDef, storeRTE)
+        Dim frmExp As New frmListing(ActiveRoute, GFKPlist, IsMastDef, IsRefDef, storeRTE)
         frmExp.ShowDialog()
     End Sub
 
