@@ -10,15 +10,15 @@ Module DGNFunctions
     Public Function CheckMicrostationInstall(ByRef WorkSpacePath As String) As Boolean
         If System.Environment.Is64BitOperatingSystem Then 'Win64
             'Get msWorkspacePath
-            Dim _KeyClassesRoot As RegistryKey
+            Dim BentleyKey As RegistryKey
             ' On 64-bit Windows the registry keeps keys for 32-bit programs under Wow6432Node, so
             ' this branch looks there.
-            _KeyClassesRoot = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Wow6432Node\\Bentley\\Microstation")
-            If Not _KeyClassesRoot Is Nothing Then
+            BentleyKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Wow6432Node\\Bentley\\Microstation")
+            If Not BentleyKey Is Nothing Then
                 Dim ExeCAD As String
                 ' Only subkeys starting with "{" are read, and if several match, the last one
                 ' listed sets WorkSpacePath.
-                For Each ExeCAD In _KeyClassesRoot.GetSubKeyNames
+                For Each ExeCAD In BentleyKey.GetSubKeyNames
                     If ExeCAD.StartsWith("{") Then 'Find ModuleID under Bentley\Microstation
                         Dim _keyExeCAD As RegistryKey
                         _keyExeCAD = Registry.LocalMachine.OpenSubKey((("SOFTWARE\\Wow6432Node\\Bentley\\Microstation\\" & ExeCAD)))
@@ -26,7 +26,7 @@ Module DGNFunctions
                         _keyExeCAD.Close()
                     End If
                 Next
-                _KeyClassesRoot.Close()
+                BentleyKey.Close()
 
                 ' Directory.Exists returns False for Nothing, an empty string or a missing folder,
                 ' so True means WorkSpacePath points at an existing directory.
@@ -40,11 +40,11 @@ Module DGNFunctions
             End If
         Else  'Win32
             'Get msWorkspacePath
-            Dim _KeyClassesRoot As RegistryKey
-            _KeyClassesRoot = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Bentley\\Microstation")
-            If Not _KeyClassesRoot Is Nothing Then
+            Dim BentleyKey As RegistryKey
+            BentleyKey = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Bentley\\Microstation")
+            If Not BentleyKey Is Nothing Then
                 Dim ExeCAD As String
-                For Each ExeCAD In _KeyClassesRoot.GetSubKeyNames
+                For Each ExeCAD In BentleyKey.GetSubKeyNames
                     If ExeCAD.StartsWith("{") Then 'Find ModuleID under Bentley\Microstation
                         Dim _keyExeCAD As RegistryKey
                         _keyExeCAD = Registry.LocalMachine.OpenSubKey((("SOFTWARE\\Bentley\\Microstation\\" & ExeCAD)))
@@ -52,7 +52,7 @@ Module DGNFunctions
                         _keyExeCAD.Close()
                     End If
                 Next
-                _KeyClassesRoot.Close()
+                BentleyKey.Close()
 
                 If IO.Directory.Exists(WorkSpacePath) Then
                     Return True
@@ -91,7 +91,7 @@ Module DGNFunctions
 #End Region
 
     'Update DGN file settings
-    Public Function UpdateDGNsettings(ByRef dgn As MicroStationDGN.Application, ByVal properties As KPprop, ByVal sender As String) As Boolean
+    Public Function UpdateDGNsettings(ByRef dgn As MicroStationDGN.Application, ByVal properties As KPprop, ByVal levelName As String) As Boolean
 
         'Check if has level
         Try
@@ -99,11 +99,11 @@ Module DGNFunctions
             Dim aLevel As MicroStationDGN.Level
             ' Any exception from AddNewLevel is ignored. The Finally block then finds the level by
             ' name and makes it active, whether it was just created or already existed.
-            aLevel = dgn.ActiveDesignFile.AddNewLevel(sender)
+            aLevel = dgn.ActiveDesignFile.AddNewLevel(levelName)
         Catch ex As Exception
             ''Handle if level already exist
         Finally
-            Dim aLevel = dgn.ActiveDesignFile.Levels.Find(sender)
+            Dim aLevel = dgn.ActiveDesignFile.Levels.Find(levelName)
             dgn.ActiveSettings.Level = aLevel
         End Try
         'Set properties
@@ -124,22 +124,22 @@ Module DGNFunctions
     End Function
 
     'Update DGN file settings
-    Public Function UpdateDGNsettings(ByRef dgn As MicroStationDGN.Application, ByVal properties As RTEprop, ByVal sender As String) As Boolean
+    Public Function UpdateDGNsettings(ByRef dgn As MicroStationDGN.Application, ByVal properties As RTEprop, ByVal levelName As String) As Boolean
 
         'Check if has level
         Try
             'create level
             Dim aLevel As MicroStationDGN.Level
-            aLevel = dgn.ActiveDesignFile.AddNewLevel(sender)
+            aLevel = dgn.ActiveDesignFile.AddNewLevel(levelName)
         Catch ex As Exception
             ''Handle if level already exist
         Finally
-            Dim aLevel = dgn.ActiveDesignFile.Levels.Find(sender)
+            Dim aLevel = dgn.ActiveDesignFile.Levels.Find(levelName)
             dgn.ActiveSettings.Level = aLevel
         End Try
 
         'Set properties
-        If sender = "Route" Then
+        If levelName = "Route" Then
             dgn.ActiveSettings.Color = properties.RteColor
         Else
             dgn.ActiveSettings.Color = properties.TPColor

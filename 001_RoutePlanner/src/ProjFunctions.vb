@@ -9,7 +9,6 @@ Module ProjFunctions
     ''' </summary>
     Public Function ComputeGridKPs(ByVal RefRoute As Class_Route, ByRef GfKpArray() As RoutePointInfo, ByRef GrKpArray() As RoutePointInfo) As Boolean
         Dim ReverseRoute As New Class_Route, FwdRouteMemory As New MemoryStream, RevRouteMemory As New MemoryStream
-        Dim RevRouteReader As New StreamWriter(FwdRouteMemory)
         If RefRoute.SaveToMemory(FwdRouteMemory) Then
             FwdRouteMemory.Position = 0
             Dim WriterStream As StreamWriter
@@ -82,7 +81,7 @@ Module ProjFunctions
         , Angle2 As Double, Deflection As Double, Outer_radious As Double _
         , Step1 As Double, Step2 As Double, Station As RoutePointInfo, KompKP As Int32 _
         , Increment As Double
-        Dim i As Int32, j As Int32, TotalLenght As Int32, LastStation As Int32, EndPointRKP As Double
+        Dim i As Int32, j As Int32, TotalLenght As Int32, LastStation As Int32, EndPointFKP As Double
         'assum k KPlist definition
         TotalLenght = RefRoute.Segments(RefRoute.SegmentCount - 1).EndPoint.FKP
         ' Assigning the Double FKP to Int32 rounds, so this brings a rounded-up value back down;
@@ -173,16 +172,16 @@ Module ProjFunctions
         KPlist(TotalLenght).X = RefRoute.Segments(RefRoute.SegmentCount - 1).EndPoint.X
         KPlist(TotalLenght).Y = RefRoute.Segments(RefRoute.SegmentCount - 1).EndPoint.Y
         'Fill in RKP values
-        EndPointRKP = RefRoute.Segments(RefRoute.SegmentCount - 1).EndPoint.FKP
+        EndPointFKP = RefRoute.Segments(RefRoute.SegmentCount - 1).EndPoint.FKP
         For j = 1 To (TotalLenght - 1)
             KPlist(j).FKP = j
             ' RKP counts back from the end KP; with an end of 12.6, KP 1 gets RKP 11.6.
-            KPlist(j).RKP = EndPointRKP - j
+            KPlist(j).RKP = EndPointFKP - j
         Next
         KPlist(0).FKP = 0
-        KPlist(0).RKP = EndPointRKP
+        KPlist(0).RKP = EndPointFKP
         ' The last slot carries the fractional end KP, not a whole value.
-        KPlist(TotalLenght).FKP = EndPointRKP
+        KPlist(TotalLenght).FKP = EndPointFKP
         KPlist(TotalLenght).RKP = 0
         Return True
     End Function
