@@ -498,7 +498,7 @@ Public Class frmDGN
         End If
 
         If CheckBox5.Checked Then
-            Dim indTP, indCP As Integer
+            Dim indTP As Integer
             UpdateDGNsettings(dgn, TPprop, "Turning Points")
             Select Case TPprop.ShapeType
                 Case MarkType.Triangle

@@ -269,7 +269,6 @@ Public Class frmKML
         ePlacemarkRte.Add(New XElement("styleUrl", "#Route"))
 
         Dim eMulti As New XElement("MultiGeometry")
-        Dim eLineStringRte As XElement
         Dim coordinat As String = ""
         Dim cou As Integer = 0
         ' The line is cut into several LineStrings at every 1000th point after 0, which also
