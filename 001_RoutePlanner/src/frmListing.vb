@@ -55,8 +55,8 @@ Public Class frmListing
         ' The designer's tsAfmt items are replaced with the ListDmsFormats captions. This keeps
         ' every clicked caption matching an entry in the lookup of the format click handler.
         AngleFormatToolStripMenuItem.DropDownItems.Clear()
-        For Each SinAz As String In AllAzmForm
-            AngleFormatToolStripMenuItem.DropDownItems.Add(New ToolStripMenuItem(SinAz))
+        For Each FmtCaption As String In AllAzmForm
+            AngleFormatToolStripMenuItem.DropDownItems.Add(New ToolStripMenuItem(FmtCaption))
         Next
 
         ' Columns 3, 4, 7, 8 and 14 hold longitude, latitude, the ellipsoidal forward and reverse
@@ -333,7 +333,7 @@ Public Class frmListing
         Dim xFmt As Integer = 2
         ' The caption's position in the ListDmsFormats list is what gets stored as the angle
         ' format. If no entry matches, the value stays at 2.
-        For xa As Integer = 0 To CInt(SXfmt.Count - 1)
+        For xa As Integer = 0 To SXfmt.Count - 1
             If SXfmt(xa) = xString Then
                 xFmt = xa
                 Exit For
@@ -361,14 +361,14 @@ Public Class frmListing
     ''' </summary>
     Private Sub TsAngleSignPm_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TsAngleSignPm.Click, TsAngleSignPrefix.Click, TsAngleSignSuffix.Click
 
-        Dim wdx As String = sender.ToString
+        Dim SignCaption As String = sender.ToString
 
         ' All three are cleared first, so exactly one sign item ends up checked.
         TsAngleSignPm.Checked = False
         TsAngleSignPrefix.Checked = False
         TsAngleSignSuffix.Checked = False
 
-        Select Case wdx
+        Select Case SignCaption
             Case "Plus / Minus"
                 TsAngleSignPm.Checked = True
                 tblFormat.AngleSign = Formattings.DmsSign.PlusMinus

@@ -87,11 +87,11 @@ Public Class frmProp
             Select Case Symbols0.Rotation
                 Case 0
                     cbRotation.SelectedIndex = 0
-                Case 1.5707963267948966
+                Case Math.PI / 2
                     cbRotation.SelectedIndex = 1
-                Case 3.141592653589793
+                Case Math.PI
                     cbRotation.SelectedIndex = 2
-                Case 4.71238898038469
+                Case Math.PI / 2 * 3
                     cbRotation.SelectedIndex = 3
             End Select
             ' Decimals must be 0..5 to index the list.
