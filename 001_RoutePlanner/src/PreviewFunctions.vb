@@ -23,7 +23,6 @@ Module PreviewFunctions
         Dim CpLabel As String, IpLabel As String
         Dim CrsAngle As Double, IntAngle As Double
         Dim TpText As String
-        Dim theLine As New Pen(Brushes.Black)
         Dim TLoc As Point, StartPoint As Point, EndPoint As Point
         Dim ChordLength As Double, CurveRadius As Double, RadChordHead As Double, SegmAngle As Double
         Dim TextOffset As Single
@@ -34,7 +33,6 @@ Module PreviewFunctions
         Dim OldKPindex As Integer = 0
         Dim adfAngleRad0 As Double, adfAngleRad1 As Double
         Dim CrvCtrl As Rectangle
-        Dim xmid As Double, ymid As Double
 
         Dim Ic As Integer
         Dim Tpvertex As New PointMark
@@ -252,8 +250,6 @@ Module PreviewFunctions
                     MyDwg.FillEllipse(Brushes.Red, ThisCP.X - 3, ThisCP.Y - 3, 7, 7)
                     MyDwg.DrawString(CpLabel, tVfont2, Brushes.Red, ThisCP)
 
-                    xmid = Route.Segments(Ic).Ipoint.X
-                    ymid = Route.Segments(Ic).Ipoint.Y
                     ThisCP.X = CInt((Route.Segments(Ic).Ipoint.X - BmpRange.Xmin) / BmpMpP)
                     ThisCP.Y = CInt(-(Route.Segments(Ic).Ipoint.Y - BmpRange.Ymax) / BmpMpP)
                     MyDwg.FillEllipse(Brushes.Red, ThisCP.X - 3, ThisCP.Y - 3, 7, 7)
@@ -399,7 +395,6 @@ Module PreviewFunctions
             DrawKPflags(MyDwg, BmpMpP, BmpRange, ErKps, ErKps.Count - 1, ErKpSetting)
         End If
 
-        theLine.Dispose()
         VrepPen.Dispose()
         VrepBrush.Dispose()
         MyDwg.Dispose()

@@ -270,7 +270,6 @@ Public Class frmKML
 
         Dim eMulti As New XElement("MultiGeometry")
         Dim coordinat As String = ""
-        Dim cou As Integer = 0
         ' The line is cut into several LineStrings at every 1000th point after 0, which also
         ' starts the next piece. With MaxGKP = 2500, the pieces hold points 0 to 1000, 1000 to
         ' 2000 and 2000 to 2500.
