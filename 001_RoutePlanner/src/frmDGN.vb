@@ -195,8 +195,8 @@ Public Class frmDGN
                 For counter = 0 To LastKP Step GFKPprop.Interval
                     If counter > 0 Then
                         ' The heading at a KP is the mean of the incoming and outgoing headings,
-                        ' half way along the turn from one to the other. At index 0 both are the outgoing heading; at the last index both are
-                        ' the incoming one.
+                        ' half way along the turn from one to the other. At index 0 both are the outgoing
+                        ' heading; at the last index both are the incoming one.
                         HdgIn = jaktools.EMath.CalcHeading(GFKPlist(counter - 1), GFKPlist(counter))
                         HdgOut = jaktools.EMath.CalcHeading(GFKPlist(Math.Min(counter, LastKP - 1)), GFKPlist(Math.Min(counter + 1, LastKP)))
                     Else

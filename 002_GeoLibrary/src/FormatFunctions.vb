@@ -75,11 +75,7 @@ Public Module FormatFunctions
                 Else
                     Return ""
                 End If
-                If CDbl(s) < 10 Then
-                    sout = Format$(CInt(d), "00") & "°" & Format$(CInt(m), "00") & "'" & Format$(CDbl(s), "00.0000") & """"
-                Else
-                    sout = Format$(CInt(d), "00") & "°" & Format$(CInt(m), "00") & "'" & Format$(CDbl(s), "00.0000") & """"
-                End If
+                sout = Format$(CInt(d), "00") & "°" & Format$(CInt(m), "00") & "'" & Format$(CDbl(s), "00.0000") & """"
                 Angle = DegRad(If(Trim(d).StartsWith("-"), -1, 1) * (Math.Abs(CInt(d)) + CInt(m) / 60 + CDbl(s) / (60 ^ 2)))
                 Return sout
             Case DMSformats.DDDMM_LONG
